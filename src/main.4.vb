@@ -1,0 +1,751 @@
+Imports System.IO
+Imports System.Threading
+Imports System.Net
+
+Partial Public Class main
+    Inherits System.Windows.Forms.Form
+
+    Implements Interfaces.IHost
+
+    '// Simultaneous download
+    Private qc As Boolean
+    Private qe As Boolean '// checkFinished
+
+    '// Progress Bars
+    Private qf() As q
+
+    Private ql As Interfaces.IScript
+
+    ''' <summary>
+    ''' qn colors bars for rows shown with images 3 and 4, and qo colors in-progress and completed
+    ''' rows.
+    ''' </summary>
+    Private qn As Color
+    Private qo As Color
+
+    ''' <summary>
+    ''' Returns False on every path; the text comes back only through returnLink.
+    ''' </summary>
+    Public Function sendHttprequestYoutube(ByRef psUrl As Object, ByRef returnLink As String) As Boolean
+        On Error Resume Next
+
+        Dim aRequest As System.Net.HttpWebRequest
+        Dim aResponse As System.Net.HttpWebResponse
+        Dim s As System.IO.Stream
+        Dim buffer() As Byte
+        Dim bytesRead, offset As Integer
+        Dim length As Integer
+
+        '' not strictly necessary, but we don't
+        '' want to hang up forever
+        aRequest = WebRequest.Create(psUrl)
+        ' Timeout covers GetResponse only; reads from the stream fall under ReadWriteTimeout
+        ' instead.
+        aRequest.Timeout = 5000
+
+        ' Any failure from here on, including a timeout, is passed over by On Error Resume Next,
+        ' and the function still goes on to decode the buffer.
+        aResponse = CType(aRequest.GetResponse, HttpWebResponse)
+        s = aResponse.GetResponseStream
+
+        '' the buffer we'll read the stream into
+        ReDim buffer(100000)
+
+        ' The buffer holds 100,001 bytes because ReDim takes an upper bound. A longer response is
+        ' cut off once length reaches zero.
+        length = buffer.Length
+        offset = 0
+        Do While length > 0
+            bytesRead = s.Read(buffer, offset, length)
+
+            '' when bytesRead is zero, then the stream is closed
+            '' and there is no more data, so we exit the loop
+            If bytesRead = 0 Then Exit Do
+
+            offset += bytesRead
+            length -= bytesRead
+        Loop
+
+        aResponse.Close()
+
+        ' The whole buffer is decoded, so bytes never filled arrive as NUL characters after the
+        ' text.
+        returnLink = System.Text.Encoding.UTF8.GetString(buffer)
+
+    End Function
+
+    Public Function retrieveYoutubeLink(ByRef psUrl As Object, ByRef returnLink As String, ByRef intitle As String) As Boolean
+        Dim mLink, mLinkTemp As String
+        Dim mLinkInsideFrame As String
+        Dim pos As Integer
+        Dim ret As Boolean
+
+        Dim mlinkpageOriginal As String
+
+        mlinkpageOriginal = psUrl
+
+        mlinkpageOriginal = jt(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200")
+        mLink = jt(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+        ' When the first extraction is empty, the marker is appended and extraction is tried once
+        ' more.
+        If mLink = String.Empty Then
+            mlinkpageOriginal = mlinkpageOriginal + "\200\200\200\201\200"
+            mLink = jt(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+        End If
+
+        mLinkTemp = "\200\200\200\201\200" + mLink
+
+        ret = sendHttprequestYoutube(mLinkTemp, mLinkInsideFrame)
+
+        pos = InStr(mLinkInsideFrame, "\200\200\200L\200")
+
+        ' pos decides where the title is read from. The page at psUrl is fetched again when the
+        ' marker was found; otherwise fk(psUrl) is used.
+        If pos > 0 Then
+            ret = sendHttprequestYoutube(psUrl, mLinkInsideFrame)
+            returnLink = qt(mLinkInsideFrame)
+            intitle = jt(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
+            intitle = jt(intitle, "\200\200\200\201\200", String.Empty)
+            intitle = jt(intitle, "\200\200\200a\201\200\200", String.Empty)
+            intitle = Trim(intitle)
+        Else
+            returnLink = qt(mLinkInsideFrame)
+            mLinkInsideFrame = fk(psUrl)
+            intitle = jt(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
+            intitle = jt(intitle, "\200\200\200\201\200", String.Empty)
+            intitle = jt(intitle, "\200\200\200a\201\200\200", String.Empty)
+            intitle = jt(intitle, "\200\200\200\201", " of ")
+            intitle = jt(intitle)
+            intitle = Trim(intitle)
+        End If
+
+        ''we have some extra formating to do
+        intitle = jt(intitle, "\200\200\200\200 ", "+")
+        intitle = jt(intitle, "\200\200\200\201", "_")
+        intitle = jt(intitle, "\200\200\200\202", "\200\200\200\202")
+        intitle = jt(intitle, "\200\200\200\203", "\200\200\200\203")
+        intitle = jt(intitle, "\200\200\200\200", "\200\200\200\200")
+        intitle = jt(intitle, "\200\201", "\200\201")
+        intitle = jt(intitle, "\200\202", "\200\202")
+        intitle = jt(intitle, "\200\200", "\200\200")
+        intitle = jt(intitle, "\200\200", "\200\200")
+        intitle = jt(intitle, "\200\203", "\200\203")
+        intitle = jt(intitle, "L ", String.Empty)
+
+        intitle = fo(intitle)
+        intitle = fl(intitle)
+        If intitle = String.Empty Then
+            intitle = "demoinit.flv"
+        End If
+
+        ' Always False; results come back only through returnLink and intitle.
+        Return False
+    End Function
+
+    Private Function qt(ByRef e As String) As String
+        Dim mL, mLink, outputlink As String
+        Dim linkarray() As String
+        Dim mText As String
+        Dim qualityStep As Integer
+        mText = jt(e, "file=  ", "\200\200\200\201\200", 1, True)
+        mText = jt(mText)
+        qualityStep = 0
+
+        linkarray = Split(mText, "\200\206")
+        qualityStep = UBound(linkarray) - 1
+
+        ' Split with no separator present returns one element (UBound 0), so the whole text is
+        ' used.
+        If UBound(linkarray) > 0 Then
+            mLink = "\200\200\200\201\200" + linkarray(0)
+            mL = jt(mLink, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+        Else
+            mLink = "\200\200\200\201\200" + mText
+            mL = jt(mLink, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+        End If
+
+        mText = jt(e, "flv[O  ", "\200\200\200\201\200", 1, True)
+        linkarray = Split(mText, "\200\206")
+
+        If UBound(linkarray) > 0 Then
+            linkarray(0) = jt(linkarray(0))
+            linkarray(0) = jt(linkarray(0), "  ", "\200\200\200\201\200")
+            mLink = "\200\200\200\201\200" + linkarray(0) + "\200\200\200\201\200"
+        Else
+            mText = jt(mText)
+            mText = jt(mText, "  ", "\200\200\200\201\200")
+            mLink = "\200\200\200\201\200" + mText + "\200\200\200\201\200"
+        End If
+
+        outputlink = jt(mLink, "\200\200\200\201\200" + mL + "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+
+        Return outputlink
+
+    End Function
+
+    Private Sub qt(ByVal psLink As String, ByVal psVideoSource As String, ByVal psTitle As String, ByRef poDownload As d)
+        Try
+
+            Dim olvi As ListViewItem
+            Dim olvi2 As ListViewItem.ListViewSubItem
+            Dim olvi3 As ListViewItem.ListViewSubItem
+            Dim olvi4 As ListViewItem.ListViewSubItem
+
+            If Me.InvokeRequired Then
+
+                ' Invoke runs this same method on the UI thread and waits for it. Both the inner
+                ' and the outer call clear qc in Finally.
+                Dim dlg As New am(AddressOf qt)
+                Me.Invoke(dlg, New Object() {psLink, psVideoSource, psTitle, poDownload})
+
+            Else
+                olvi = New ListViewItem
+                olvi.Text = poDownload.az
+                ' Rows are found later by comparing Tag with bf, so bf must differ between
+                ' entries.
+                olvi.Tag = poDownload.bf
+                olvi.ImageIndex = 3
+
+                olvi2 = New ListViewItem.ListViewSubItem
+                olvi2.Text = String.Empty
+                olvi.SubItems.Add(olvi2)
+
+                olvi3 = New ListViewItem.ListViewSubItem
+                olvi3.Text = "NaN"
+                olvi.SubItems.Add(olvi3)
+
+                olvi4 = New ListViewItem.ListViewSubItem
+                olvi4.Text = String.Empty
+                olvi.SubItems.Add(olvi4)
+
+                lst_downloads.Items.Add(olvi)
+
+                Application.DoEvents()
+                Me.ListView_AddProgressBar(lst_downloads, olvi.Index, 2)
+
+            End If
+        Catch ex As Exception
+        Finally
+            ' qc is cleared here even when adding the row throws, which releases the passes in qv.
+            qc = False
+        End Try
+    End Sub
+
+    Private Sub qt(ByVal psUserId As String, ByVal psVideoUrl As String, ByVal psTitle As String)
+        Dim mstatus As String
+
+        mstatus = fu(r.kq(84119048), r.kq(84119094), String.Empty)
+        ' The report is sent only when the status read back is exactly "releaseserver", and fk's
+        ' result is discarded.
+        If mstatus = "releaseserver" Then
+
+            fk(r.kq(84118995) & psVideoUrl & "&userID=" & psUserId)
+        End If
+    End Sub
+
+    Private Function ys(ByVal psVideoId As String) As Boolean
+
+        On Error Resume Next
+        Dim n As Integer
+        ys = False
+
+        For n = 0 To fa.Length - 1
+            If fa(n) IsNot Nothing Then
+                ' Only an entry with the same id and bm False counts; empty slots are skipped.
+                If fa(n).ay = psVideoId And Not fa(n).bm Then
+                    ys = True
+                    Exit For
+                End If
+            End If
+        Next
+    End Function
+
+    Private Sub qt(ByVal psVideoId As String, ByVal piStateImage As Integer, ByVal psState As String, ByVal psProgress As String, ByVal plProgressValue As Long, ByVal poColor As Color, ByVal psInfo As String)
+        Dim n As Integer, mIndex As Integer
+        If Me.InvokeRequired Then
+            Dim dlg As New ao(AddressOf qt)
+            Me.Invoke(dlg, New Object() {psVideoId, piStateImage, psState, psProgress, plProgressValue, poColor, psInfo})
+            Return
+        End If
+
+        For n = 0 To Me.lst_downloads.Items.Count - 1
+            If lst_downloads.Items(n).Tag = psVideoId Then
+
+                ' When state, progress text, image and info all match, nothing is written, not
+                ' even the bar, so repeated passes leave an unchanged row alone.
+                If lst_downloads.Items(n).SubItems(1).Text = psState And lst_downloads.Items(n).SubItems(2).Text = psProgress And lst_downloads.Items(n).ImageIndex = piStateImage And lst_downloads.Items(n).SubItems(3).Text = psInfo Then
+                    Exit For
+                End If
+                lst_downloads.Items(n).ImageIndex = piStateImage
+                lst_downloads.Items(n).SubItems(1).Text = psState
+                lst_downloads.Items(n).SubItems(2).Text = psProgress
+                lst_downloads.Items(n).SubItems(3).Text = psInfo
+
+                ' Bar slot n + 1 belongs to list row n. Slot 0 is never paired with a row, which
+                ' is why rc leaves qf with one empty slot.
+                If mIndex <= qf.Length Then
+                    If qf(n + 1) IsNot Nothing Then
+
+                        qf(n + 1).BarColor = poColor
+                        qf(n + 1).Value = CInt(plProgressValue)
+                    End If
+
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Private Sub qt(ByVal piIndex As Integer)
+        Dim n As Integer
+        Dim mindex As Integer
+        Try
+            ' Bars are not moved when a row goes away. From the removed row's slot onward each bar
+            ' copies the color and value of the next one, then the last bar is disposed and qf
+            ' shrinks by one. Example: slots 0..3 serve rows 0..2; removing row 1 copies slot 3
+            ' into slot 2 and drops slot 3.
+            For n = piIndex + 1 To (qf.Length - 2)
+
+                If qf(n) IsNot Nothing Then
+                    qf(n).BarColor = qf(n + 1).CurrentColor
+                    qf(n).Value = qf(n + 1).Value
+                End If
+
+            Next
+            mindex = qf.Length
+            mindex = mindex - 1
+            If qf(mindex) IsNot Nothing Then
+                qf(mindex).Dispose()
+                qf(mindex) = Nothing
+            End If
+            ReDim Preserve qf(mindex - 1)
+
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub qv(ByVal sender As Object, ByVal e As EventArgs)
+
+        Dim n As Integer
+        Try
+            Dim mfile As FileInfo
+
+            Dim mcount As Long
+            Dim mcounter As Integer
+            Dim mreceived, mbyteRead, mpercentage, mfilesize As Long
+            Dim mindex As Integer
+
+            Application.DoEvents()
+
+            If qe Then
+                Exit Sub
+            End If
+
+            ' rd raises qc while it grows fa and adds the row, so no pass runs over an entry that
+            ' is only half added.
+            If qc Then
+                Exit Sub
+            End If
+            qe = True
+            lbl_active_downloads_number.Text = lst_downloads.Items.Count.ToString + " of " + gl
+            ''Check which downloads have been completed
+1:
+
+            If qc Then Exit Sub
+            For n = 0 To fa.Length - 1
+                If qc Then Exit Sub
+                If fa(n) IsNot Nothing Then
+                    If fa(n).bm And fa(n).bn = False Then
+                        Dim m2 As Integer
+                        For m2 = 0 To lst_downloads.Items.Count - 1
+                            If fa(n).bf = lst_downloads.Items(m2).Tag Then
+
+                                lst_downloads.Items(m2).Remove()
+                                fa(n).bn = True
+
+                                qt(m2) ''Remove the progress bar for this item
+                                ' Removing a row shifts every later row index and bar slot, so the
+                                ' scan starts again from the first entry. bn is set first, so the
+                                ' same entry cannot match again and the restarts end.
+                                GoTo 1
+                            End If
+                        Next
+                    End If
+                End If
+            Next
+            If qc Then Exit Sub
+            ''As we are downloading files in a simultaneous way we check for the file limit
+            mcounter = 0
+            For n = 0 To fa.Length - 1
+                If qc Then Exit Sub
+                If fa(n) IsNot Nothing Then
+                    If fa(n).br = 1 Then
+                        mcounter = mcounter + 1
+                    End If
+                End If
+            Next
+            ''We check the number of files in waiting state with this code
+            If qc Then Exit Sub
+
+            mindex = 0
+            For n = 0 To fa.Length - 1
+                If qc Then Exit Sub
+                If fa(n) IsNot Nothing Then
+                    If fa(n).bc = 1 And fa(n).bd = False Then
+                        mindex = mindex + 1
+                    End If
+                End If
+            Next
+            If qc Then Exit Sub
+            ''If the number of files in waiting state is lower we set as waiting state the first starting state file
+            If mindex < fb Then
+                ' Only the first entry in state 0 is advanced each pass, even when several slots
+                ' are free.
+                For n = 0 To fa.Length - 1
+                    If qc Then Exit Sub
+                    If fa(n) IsNot Nothing Then
+                        If fa(n).bc = 0 And fa(n).bd = False Then
+                            fa(n).cb()
+                            Exit For
+                        End If
+                    End If
+                Next
+            End If
+
+            If qc Then Exit Sub
+
+            For n = 0 To fa.Length - 1
+                If qc Then Exit Sub
+                If fa(n) IsNot Nothing Then
+                    If fa(n).bo Then
+                        Continue For
+                    End If
+                    Dim m2 As Integer
+                    If fa(n).bn = False Then
+
+                        mreceived = 0
+                        mbyteRead = 0
+                        mpercentage = 0
+                        mfilesize = 0
+                        m2 = 0
+                        For m2 = 0 To lst_downloads.Items.Count - 1
+                            If qc Then Exit Sub
+                            If fa(n).bf = lst_downloads.Items(m2).Tag Then
+
+                                If fa(n).bc = 2 Then
+                                    If fa(n).br = 2 Then
+                                        ' When bz is set, the path is refreshed from
+                                        ' downloadClient before the size check, so the size is
+                                        ' read from the current file.
+                                        If fa(n).bz Then
+                                            fa(n).ba = fa(n).downloadClient.co
+                                        End If
+
+                                        ' A missing file is given 1024 bytes, the smallest size
+                                        ' that passes the check below, so it is reported as
+                                        ' finished instead of deleted.
+                                        mcount = 0
+                                        If File.Exists(fa(n).ba) Then
+                                            mfile = New FileInfo(fa(n).ba)
+                                            mcount = mfile.Length
+                                        Else
+                                            mcount = 1024
+                                        End If
+
+                                        ' Example: an 800-byte file is deleted and the entry ends
+                                        ' in state 11. A 1024-byte file is kept and ends in state
+                                        ' 10.
+                                        If mcount < 1024 Then ''Deleting corrupted video files 
+                                            fa(n).bc = 6
+                                            File.Delete(fa(n).ba)
+                                            qt(fa(n).bf, 4, r.kq(84118931), r.kq(84118916), 0, qn, String.Empty)
+                                            fa(n).bc = 11
+                                        Else
+                                            qt(fa(n).bf, 2, gn, r.kq(84118916), 100, qo, String.Empty)
+                                            fa(n).bc = 10
+                                        End If
+
+                                    ElseIf fa(n).br = 1 Then
+
+                                        qt(fa(n).bf, 1, go & " of " & fa(n).bv & r.kq(84118960), fa(n).bw.ToString & r.kq(84118973), fa(n).bw.ToString, qo, "info: do a right click on an item of link list to see available options")
+
+                                    Else
+                                        qt(fa(n).bf, 3, gq, String.Empty, 100, qn, String.Empty)
+
+                                    End If
+
+                                    ' At most one entry starts per pass. The Return ends the pass
+                                    ' right after ci, and Finally still clears qe.
+                                    If mcounter < fc AndAlso (fa(n).br = 0 And Not c.xd().yk.Visible) Then
+                                        fa(n).br = 1
+                                        fa(n).ci()
+                                        Return
+                                    End If
+                                    ' File.Move throws when the destination exists. The outer
+                                    ' Catch then ends the whole pass, and bp stays set so the
+                                    ' rename is tried again on the next pass.
+                                    If fa(n).bp Then
+                                        File.Move(fa(n).ba, fa(n).bq)
+                                        fa(n).ba = fa(n).bq
+                                        fa(n).bp = False
+                                    End If
+                                ElseIf fa(n).bc = 6 Then
+                                    fa(n).be = gr
+                                    fa(n).bd = True
+                                    fa(n).bc = 6
+
+                                    qt((m2), 4, fa(n).be, 0, 0, qn, String.Empty)
+                                End If
+
+                            End If
+                        Next
+                    End If
+                End If
+            Next
+        Catch ex As Exception
+
+        Finally
+            qe = False
+        End Try
+    End Sub
+
+    Private Function qt(ByVal plTotal As Long, ByVal plRead As Long) As String
+        Dim mPercentage As String
+        ' A zero or negative total or read gives "NaN", which also keeps the division off zero.
+        ' Example: 500 of 2,000 gives 25 and 1 of 3 gives 33.33, each followed by the suffix.
+        If plTotal <= 0 Or plRead <= 0 Then
+            mPercentage = "NaN"
+        Else
+            Dim mFilesize As Double
+            mFilesize = plRead
+            mFilesize = (mFilesize / plTotal) * 100
+
+            mFilesize = Math.Round(mFilesize, 2)
+            mPercentage = mFilesize.ToString & r.kq(84118973)
+        End If
+
+        Return mPercentage
+    End Function
+
+    Private Function yt(ByVal plTotal As Long, ByVal plRead As Long) As Long
+        Dim mPercentage As Long
+        If plTotal <= 0 Or plRead <= 0 Then
+            mPercentage = 0
+        Else
+            Dim mFilesize As Double
+
+            mFilesize = plRead
+            mFilesize = (mFilesize / plTotal) * 100
+            ' Math.Round uses banker's rounding by default, so 12.5 becomes 12 and 13.5 becomes
+            ' 14.
+            mFilesize = Math.Round(mFilesize, 0)
+            mPercentage = CType(mFilesize.ToString, Long)
+        End If
+
+        Return mPercentage
+    End Function
+
+    Private Function qt(ByVal plBytes As Long) As String
+        Dim mfilesize As String
+
+        mfilesize = plBytes.ToString & r.kq(84118948)
+
+        Return mfilesize
+    End Function
+    Private Function qu(ByVal plBytes As Long) As String
+        Dim mFilesizeMb As String
+
+        Dim mFilesize As Double
+
+        mFilesize = plBytes
+        ' Divides by 1024 twice; 1,572,864 bytes gives 1.5.
+        mFilesize = mFilesize / 1024
+        mFilesize = mFilesize / 1024
+        mFilesize = Math.Round(mFilesize, 2)
+        mFilesizeMb = mFilesize.ToString & r.kq(84118864)
+
+        Return mFilesizeMb
+    End Function
+
+    Private Sub qw(ByVal sender As Object, ByVal e As EventArgs)
+        ' Clipboard errors, such as another process holding the clipboard, jump to ExitHandler
+        ' with no message.
+        On Error GoTo ExitHandler
+        Dim clipboardData As IDataObject
+        Dim mclipboard As String
+
+        clipboardData = Clipboard.GetDataObject()
+        If clipboardData.GetDataPresent(DataFormats.Text) Then
+            mclipboard = clipboardData.GetData(DataFormats.Text)
+
+            ' Only text starting with "http" or "www", in any case, is copied into the address
+            ' box. Mid returns what exists on shorter text, so short clipboard text does not
+            ' throw.
+            If LCase(Mid(mclipboard, 1, 4)) = "http" Or LCase(Mid(mclipboard, 1, 3)) = "www" Then
+
+                txt_address.Text = mclipboard
+            End If
+
+        End If
+
+        clipboardData = Nothing
+ExitHandler:
+    End Sub
+
+    Private Sub rc()
+        On Error Resume Next
+        Dim n As Integer
+        For n = 0 To qf.Length - 1
+            If qf(n) IsNot Nothing Then
+                qf(n).Dispose()
+                qf(n) = Nothing
+            End If
+        Next
+        ' Each array is left with one empty slot. This matches the slot-0 offset for bars and the
+        ' spare last slot rd fills in fa.
+        ReDim qf(0)
+
+        For n = 0 To fa.Length - 1
+            If fa(n) IsNot Nothing Then
+                fa(n).ce()
+            End If
+        Next
+        ReDim fa(0)
+
+        lst_downloads.Items.Clear()
+
+    End Sub
+
+    Private Sub qx(ByVal sender As Object, ByVal e As EventArgs)
+        rc()
+
+    End Sub
+
+    Private Sub rd()
+        Dim n As Integer
+
+        Dim mFilename As String
+        Dim mtitle As String
+        Dim mvideosource As String
+        Dim mclsDownloadPopulate As d
+        Dim myfilesize As Long
+        Try
+            changeStateMultiple(False)
+            For n = 0 To fh.Length - 1
+
+                ' Without fg, the 21st link (index 20) stops the loop with a message. Links before
+                ' it are already queued, and Finally still calls changeStateMultiple(True).
+                If fg = False Then
+                    If n = 20 Then
+
+                        MsgBox(hc, MsgBoxStyle.Exclamation, r.kq(84120918))
+                        Return
+                    End If
+                End If
+
+                If InStr(LCase(fh(n).ToLower), LCase("youtu.be/")) > 0 Then
+                    fk("youtu.be/")
+                End If
+                If InStr(LCase(fh(n).ToLower), LCase("www.youtube.com")) > 0 Then
+                    fk("www.youtube.com")
+                End If
+                If InStr(LCase(fh(n).ToLower), LCase("www.in.")) > 0 Then
+                    fk("yatube")
+                End If
+                If InStr(LCase(fh(n).ToLower), LCase("pornotube.com")) > 0 Then
+                    fk("pornotube.com")
+                End If
+                If InStr(LCase(fh(n).ToLower), LCase("xvideos.com")) > 0 Then
+                    fk("xvideos.com")
+                End If
+                If InStr(LCase(fh(n).ToLower), LCase("yahoo.co")) > 0 Then
+                    fh(n) = r.kq(84118467) & fh(n).ToLower
+                End If
+                If InStr(LCase(fh(n).ToLower), LCase("video.google.")) > 0 Then
+                    fk("video.google.")
+                End If
+                If InStr(LCase(fh(n).ToLower), LCase("metacafe.com")) > 0 Then
+                    fk("metacafe.com")
+                End If
+
+                mFilename = String.Empty
+
+                If qt(fh(n), mFilename) Then
+
+                    If qu(mFilename) Then
+                        mvideosource = String.Empty
+                        mtitle = String.Empty
+                        If ql IsNot Nothing Then
+                            ql.getDownloadLink(fh(n), mtitle, mvideosource)
+
+                            qc = True
+                            ' The new entry takes fa's last slot and fa then grows by one, so an
+                            ' empty slot stays at the end. Example: after rc, fa has one empty
+                            ' slot 0; the entry goes there and fa grows to two slots.
+                            myfilesize = fa.Length - 1
+                            xp()
+
+                            mclsDownloadPopulate = New d
+
+                            mvideosource = fk(mvideosource, "\200")
+                            ' The text is cut to 255 characters first and trimmed after, and the
+                            ' fixed name is used if nothing is left.
+                            If mvideosource.Length > 255 Then
+                                mvideosource = mvideosource.Substring(0, 255)
+                            End If
+                            mvideosource = mvideosource.Trim()
+                            If mvideosource.Length = 0 Then mvideosource = "demosubmit.flv"
+
+                            mclsDownloadPopulate.cb(mtitle, mvideosource, i.ex & mvideosource & "", fh(n))
+
+                            ReDim Preserve fa(fa.Length)
+                            fa(myfilesize) = mclsDownloadPopulate
+                            fa(myfilesize).bo = False
+
+                            qt(fh(n), mvideosource, mtitle, fa(myfilesize))
+
+                            qc = False
+                        End If
+
+                    End If
+
+                Else
+                    Application.DoEvents()
+                    Thread.Sleep(100)
+                    myDownloader.getVideoLinkAsync(fh(n))
+
+                End If
+
+            Next
+
+        Catch ex As Exception
+
+        Finally
+            changeStateMultiple(True)
+
+        End Try
+    End Sub
+
+    Private Sub qy(ByVal sender As Object, ByVal e As EventArgs)
+        c.xd().yi.Show()
+    End Sub
+
+    Public Sub hostShowMessage(ByVal Message As String) Implements Interfaces.IHost.hostShowMessage
+        Windows.Forms.MessageBox.Show(Message)
+    End Sub
+
+    Public Function hostDecodeHTML(ByVal myString As String) As String Implements Interfaces.IHost.hostDecodeHTML
+        Return fo(myString)
+
+    End Function
+
+    Public Function hostRemoveInvalidChar(ByVal filename As String) As String Implements Interfaces.IHost.hostRemoveInvalidChar
+        Return fl(filename)
+    End Function
+
+    Public Function hostReplaceHtmlCode(ByRef VideoSource As String) As String Implements Interfaces.IHost.hostReplaceHtmlCode
+        Return jt(VideoSource)
+    End Function
+
+
+End Class
