@@ -20,6 +20,12 @@ Public Class ManualURL
         ' This uses the same separator that Button3 appends after each file line, so every loaded
         ' line becomes one entry. The trailing separator adds an empty last entry.
         ManualDownload = Split(Me.TextBox1.Text, kq(84121470))
+        ' Shown as a dialog (Resume), the caller starts the batch itself.
+        If Not Me.Modal Then
+            M = fileContainerNumber
+            t = New System.Threading.Thread(AddressOf M.rd)
+            t.Start()
+        End If
         Me.Close()
 
     End Sub

@@ -26,19 +26,19 @@ Public Class PAram
         End If
 
         ' Byte to MB
-        maxdownload.Text = gMaxbyte
+        maxdownload.Text = gMaxbyte & " MB"
         ' On a DropDownList, setting Text selects only an item whose text matches exactly. A
         ' selection made here raises SelectedIndexChanged, which writes the value back to the
         ' settings file.
-        maxconvert.Text = gMaxConverytToFile
+        maxconvert.Text = gMaxConverytToFile & " MB"
 
         ' A missing key is stored as "0" before it is read.
-        If ReadText(AllVideoDownloaderRegIniFile, "Information", "") = "" Then
-            WriteText(AllVideoDownloaderRegIniFile, "Information", "0")
+        If readConfig.readValue(AllVideoDownloaderRegIniFile, "Information", "") = "" Then
+            readConfig.writeValue(AllVideoDownloaderRegIniFile, "Information", "0")
         End If
 
         ' Any stored value other than "1" leaves the box unchecked.
-        If ReadText(AllVideoDownloaderRegIniFile, "Information", "") = "1" Then
+        If readConfig.readValue(AllVideoDownloaderRegIniFile, "Information", "") = "1" Then
             cbInformation.Checked = True
         Else
             cbInformation.Checked = False
@@ -68,12 +68,12 @@ Public Class PAram
         gProxyUser = proxyUser.Text
 
         If CheckProxy.Checked = True Then
-            My.Forms.MainForm.myDownloader.isUsingProxy = 1
+            My.Forms.main.myDownloader.isUsingProxy = 1
         Else
-            My.Forms.MainForm.myDownloader.isUsingProxy = 0
+            My.Forms.main.myDownloader.isUsingProxy = 0
         End If
-        My.Forms.MainForm.myDownloader.proxyName = gProxyName
-        My.Forms.MainForm.myDownloader.proxyUser = gProxyUser
+        My.Forms.main.myDownloader.proxyName = gProxyName
+        My.Forms.main.myDownloader.proxyUser = gProxyUser
 
         Me.Close()
     End Sub
@@ -82,20 +82,20 @@ Public Class PAram
         ' Val keeps only the leading number and drops the unit: "500 MB" gives 500, "1.5 Gb" gives
         ' 1.5, "3GB" gives 3.
         gMaxConverytToFile = Val(maxconvert.Text)
-        WriteText(AllVideoDownloaderRegIniFile, "MaxconverytoFile", gMaxConverytToFile.ToString.Trim)
+        readConfig.writeValue(AllVideoDownloaderRegIniFile, "MaxconverytoFile", gMaxConverytToFile.ToString.Trim)
     End Sub
 
     Private Sub cbInformation_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbInformation.CheckedChanged
         If cbInformation.Checked = True Then
-            WriteText(AllVideoDownloaderRegIniFile, "Information", "1")
+            readConfig.writeValue(AllVideoDownloaderRegIniFile, "Information", "1")
         Else
-            WriteText(AllVideoDownloaderRegIniFile, "Information", "0")
+            readConfig.writeValue(AllVideoDownloaderRegIniFile, "Information", "0")
         End If
     End Sub
 
     Private Sub maxdownload_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maxdownload.SelectedIndexChanged
         gMaxbyte = Val(maxdownload.Text)
-        WriteText(AllVideoDownloaderRegIniFile, "Maxbyte", gMaxbyte.ToString.Trim)
+        readConfig.writeValue(AllVideoDownloaderRegIniFile, "Maxbyte", gMaxbyte.ToString.Trim)
     End Sub
 
     Private Sub PAram_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -30,7 +30,7 @@ Public Class Purchase
         btnClose.Text = XmlStringI.UNLOCK_CLOSE
         BtnBuy.Text = XmlStringI.UNLOCK_BUY
         lblEmail.Text = XmlStringI.UNLOCK_PURCHASEEMAIL
-        mailLaunchVerifier = GetLanguageSetting(UrlRemoteAddress.LANGUAGE_SETTING, HKDExport.REG_LANGUAGE_KEY, String.Empty)
+        mailLaunchVerifier = readConfig.readValue(UrlRemoteAddress.LANGUAGE_SETTING, HKDExport.REG_LANGUAGE_KEY, String.Empty)
 
         If mailLaunchVerifier = SoftVar.STREng Then
             PictureBox2.Image = ImageNEX.pur1
@@ -48,12 +48,12 @@ Public Class Purchase
         user_email = txtEmail.Text
         uk = txtKey.Text
         If VerifyKey(user_email, uk) Then
-            RegFileIO.WriteRegistryKey(GlobalValue.PRODUCT_REG_NAME, GlobalValue.USEREMAIL_NAME, user_email)
-            RegFileIO.WriteRegistryKey(GlobalValue.PRODUCT_REG_NAME, GlobalValue.USERKEY_NAME, uk)
+            readConfig.writeValue(GlobalValue.PRODUCT_REG_NAME, GlobalValue.USEREMAIL_NAME, user_email)
+            readConfig.writeValue(GlobalValue.PRODUCT_REG_NAME, GlobalValue.USERKEY_NAME, uk)
             btnRegister.Visible = False
-            IW.isFeatureMode = True
-            MainTreen.Instance.PlayerControl.GetMyPurchaseLinkLabel().Visible = False
-            MainTreen.Instance.PlayerControl.GetProVesionLabel().Visible = False
+            IS_REGISTERED = True
+            My.Forms.main.linkstatuslabel.Visible = False
+            My.Forms.main.linkstatuslabel.Visible = False
             txtEmail.Enabled = False
             txtKey.Enabled = False
             BtnBuy.Enabled = False
@@ -68,7 +68,7 @@ Public Class Purchase
     End Sub
 
 #Region "Check Key Function"
-    Private Function VerifyKey(ByVal purchase_email As String, ByVal unlock_key As String) As Boolean
+    Friend Shared Function VerifyKey(ByVal purchase_email As String, ByVal unlock_key As String) As Boolean
         Dim _isTrue As Boolean = False
 
         Dim URL As String = UrlRemoteAddress.REG_EMAIL_ADDRESS & purchase_email & UrlRemoteAddress.REG_KEY_ADDRESS & unlock_key

@@ -5,11 +5,11 @@ Partial Class main
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub qt() Handles Me.FormClosing
+    Private Sub InitializeComponent()
         ' Builds every component and control of the form and arranges them. All pixel sizes below
         ' are at the 6x13 font base set near the end, and they scale together when the system font
         ' differs.
-        Me.ns = New System.ComponentModel.Container
+        Me.components = New System.ComponentModel.Container
         ' Images, icons and image streams are read from the form's resource file by key
         ' ("name.Property"). If a control is renamed here but its resource key is not, GetObject
         ' returns Nothing and the image is lost without an error.
@@ -28,7 +28,7 @@ Partial Class main
         Me.Label1 = New System.Windows.Forms.Label
         ' Passing ns registers the component in the container, so disposing the container also
         ' disposes the menu, image lists, timers and tooltip.
-        Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip(Me.ns)
+        Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.add = New System.Windows.Forms.ToolStripMenuItem
         Me.remove = New System.Windows.Forms.ToolStripMenuItem
         ' Despite their names, removeall, ToolStripButton3 and ToolStripButton6 are separators.
@@ -39,8 +39,13 @@ Partial Class main
         Me.arr9 = New System.Windows.Forms.ToolStripMenuItem
         Me.arr10 = New System.Windows.Forms.ToolStripSeparator
         Me.pro = New System.Windows.Forms.ToolStripMenuItem
-        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.ns)
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.ns)
+        Me.DismissAllToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ClearItemsListBox = New System.Windows.Forms.ToolStripMenuItem
+        Me.CopyItemURLToClipboard = New System.Windows.Forms.ToolStripMenuItem
+        Me.ClipboardMonitor_MenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ClipperControl_MenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.btn_newdownload = New System.Windows.Forms.ToolStripButton
         Me.ToolStripButton3 = New System.Windows.Forms.ToolStripSeparator
@@ -53,9 +58,9 @@ Partial Class main
         Me.btn_info = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
         Me.btn_settings = New System.Windows.Forms.ToolStripButton
-        Me.brokentimer = New System.Windows.Forms.Timer(Me.ns)
+        Me.brokentimer = New System.Windows.Forms.Timer(Me.components)
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.ns)
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.urltextbox = New System.Windows.Forms.TextBox
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
         Me.WebBrowser1 = New System.Windows.Forms.WebBrowser
@@ -76,7 +81,7 @@ Partial Class main
         Me.savetext = New System.Windows.Forms.TextBox
         Me.saveto = New System.Windows.Forms.Button
         Me.label_resolution = New System.Windows.Forms.Button
-        Me.ImageList3 = New System.Windows.Forms.ImageList(Me.ns)
+        Me.ImageList3 = New System.Windows.Forms.ImageList(Me.components)
         ' Layout is suspended on every container before its properties and children change, so it
         ' is not recomputed after each assignment. The matching ResumeLayout/PerformLayout calls
         ' at the end must stay paired with these.
@@ -102,7 +107,7 @@ Partial Class main
         '
         'ToolStripDropDownButton1
         '
-        Me.ToolStripDropDownButton1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VideoDownloader_MenuItem, Me.arr5})
+        Me.ToolStripDropDownButton1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VideoDownloader_MenuItem, Me.ClipboardMonitor_MenuItem, Me.ClipperControl_MenuItem, Me.arr5})
         Me.ToolStripDropDownButton1.Image = CType(resources.GetObject("ToolStripDropDownButton1.Image"), System.Drawing.Image)
         Me.ToolStripDropDownButton1.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ToolStripDropDownButton1.Name = "ToolStripDropDownButton1"
@@ -177,7 +182,7 @@ Partial Class main
         '
         'ContextMenuStrip2
         '
-        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.add, Me.remove, Me.removeall, Me.arr7, Me.arr8, Me.arr9, Me.arr10, Me.pro})
+        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.add, Me.remove, Me.removeall, Me.arr7, Me.arr8, Me.arr9, Me.arr10, Me.pro, Me.DismissAllToolStripMenuItem, Me.ClearItemsListBox, Me.CopyItemURLToClipboard})
         Me.ContextMenuStrip2.Name = "ContextMenuStrip2"
         Me.ContextMenuStrip2.Size = New System.Drawing.Size(236, 132)
         '
@@ -228,6 +233,31 @@ Partial Class main
         Me.pro.Name = "pro"
         Me.pro.Size = New System.Drawing.Size(235, 22)
         Me.pro.Text = "Properties"
+        '
+        'DismissAllToolStripMenuItem
+        '
+        Me.DismissAllToolStripMenuItem.Name = "DismissAllToolStripMenuItem"
+        Me.DismissAllToolStripMenuItem.Text = "Dismiss Failed Downloads"
+        '
+        'ClearItemsListBox
+        '
+        Me.ClearItemsListBox.Name = "ClearItemsListBox"
+        Me.ClearItemsListBox.Text = "Clear Link Box"
+        '
+        'CopyItemURLToClipboard
+        '
+        Me.CopyItemURLToClipboard.Name = "CopyItemURLToClipboard"
+        Me.CopyItemURLToClipboard.Text = "Pending Links"
+        '
+        'ClipboardMonitor_MenuItem
+        '
+        Me.ClipboardMonitor_MenuItem.Name = "ClipboardMonitor_MenuItem"
+        Me.ClipboardMonitor_MenuItem.Text = "Clipboard Monitor"
+        '
+        'ClipperControl_MenuItem
+        '
+        Me.ClipperControl_MenuItem.Name = "ClipperControl_MenuItem"
+        Me.ClipperControl_MenuItem.Text = "Clipboard Control"
         '
         'ImageList1
         '
@@ -723,6 +753,55 @@ Partial Class main
         Me.Name = "main"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "ToolStripStatusLabel1"
+        '
+        'Handlers
+        '
+        AddHandler Me.btn_newdownload.Click, AddressOf Me.AD_ManualUrl_ToolStripItem_Click
+        AddHandler Me.btn_pause.Click, AddressOf Me.qx
+        AddHandler Me.btn_resume.Click, AddressOf Me.SpyClipboard
+        AddHandler Me.btn_remove.Click, AddressOf Me.deleteDownloadAndFile
+        AddHandler Me.btn_info.Click, AddressOf Me.Editinfo
+        AddHandler Me.btn_settings.Click, AddressOf Me.SetGlobalProxy
+        AddHandler Me.btn_download.Click, AddressOf Me.AddLinkToQueueHandler
+        AddHandler Me.btn_newdownload.MouseEnter, AddressOf Me.AD_ManualUrl_ToolStripItem_MouseEnter
+        AddHandler Me.btn_newdownload.MouseLeave, AddressOf Me.AD_ManualUrl_ToolStripItem_MouseLeave
+        AddHandler Me.btn_pause.MouseEnter, AddressOf Me.ClearListBox_ToolStripItem_MouseEnter
+        AddHandler Me.btn_pause.MouseLeave, AddressOf Me.ClearListBox_ToolStripItem_MouseLeave
+        AddHandler Me.btn_resume.MouseEnter, AddressOf Me.AddFromClipBoard_ToolStripItem_MouseEnter
+        AddHandler Me.btn_resume.MouseLeave, AddressOf Me.AddFromClipBoard_ToolStripItem_MouseLeave
+        AddHandler Me.btn_remove.MouseEnter, AddressOf Me.RemoveSelected_ToolStripItem_MouseEnter
+        AddHandler Me.btn_remove.MouseLeave, AddressOf Me.RemoveSelected_ToolStripItem_MouseLeave
+        AddHandler Me.btn_info.MouseEnter, AddressOf Me.MoveUp_ToolStripItem_MouseEnter
+        AddHandler Me.btn_info.MouseLeave, AddressOf Me.MoveUp_ToolStripItem_MouseLeave
+        AddHandler Me.btn_settings.MouseEnter, AddressOf Me.MoveDown_ToolStripItem_MouseEnter
+        AddHandler Me.btn_settings.MouseLeave, AddressOf Me.MoveDown_ToolStripItem_MouseLeave
+        AddHandler Me.res.SelectedIndexChanged, AddressOf Me.LinkFormatChanged
+        AddHandler Me.res.MeasureItem, AddressOf Me.historyToolbarKey_MeasureItem
+        AddHandler Me.res.DrawItem, AddressOf Me.historyToolbarKey_DrawItem
+        AddHandler Me.res.KeyDown, AddressOf Me.removeAddQueue
+        AddHandler Me.Button3.Click, AddressOf Me.srchDownloadsLnk
+        AddHandler Me.saveto.Click, AddressOf Me.changeSaveLocation
+        AddHandler Me.label_resolution.Click, AddressOf Me.infolocation
+        AddHandler Me.VideoDownloader_MenuItem.Click, AddressOf Me.qy
+        AddHandler Me.ClipboardMonitor_MenuItem.Click, AddressOf Me.SetClipboardMonitor
+        AddHandler Me.ClipperControl_MenuItem.Click, AddressOf Me.ClipperControlButton
+        AddHandler Me.savedirstatuslabel.Click, AddressOf Me.srhdwldsFLD
+        AddHandler Me.linkstatuslabel.Click, AddressOf Me.becomeVIP
+        AddHandler Me.add.Click, AddressOf Me.AddFromClipBoard_ToolStripItem_Click
+        AddHandler Me.remove.Click, AddressOf Me.deleteFromDownloadList
+        AddHandler Me.DismissAllToolStripMenuItem.Click, AddressOf Me.DismissFailedDownloads
+        AddHandler Me.ClearItemsListBox.Click, AddressOf Me.clearcurrentLink
+        AddHandler Me.CopyItemURLToClipboard.Click, AddressOf Me.ShowUnhandlerClipboardURLs
+        AddHandler Me.ContextMenuStrip2.Opening, AddressOf Me.selectedDownloadChangedEvent
+        AddHandler Me.listview1.KeyDown, AddressOf Me.DownloadListviewKeyDown
+        AddHandler Me.listview1.MouseDoubleClick, AddressOf Me.httpOpener
+        AddHandler Me.listview1.ColumnWidthChanged, AddressOf Me.resetWebForm
+        AddHandler Me.listview1.MouseWheel, AddressOf Me.resetWebForm
+        AddHandler Me.listview1.Resize, AddressOf Me.ResetKrkWebfrm
+        AddHandler Me.listview1.MouseUp, AddressOf Me.ReloadKrkWebFrm
+        AddHandler Me.Resize, AddressOf Me.resetOnBrowserChange
+        AddHandler Me.Timer1.Tick, AddressOf Me.qv
+        AddHandler Me.brokentimer.Tick, AddressOf Me.qw
         ' ResumeLayout(False) ends the suspension without a layout pass. The PerformLayout call
         ' after each container then lays it out once, with all its children already in place.
         Me.StatusStrip.ResumeLayout(False)

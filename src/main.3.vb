@@ -19,9 +19,9 @@ Partial Public Class main
     Private ThreadEnded As Boolean
 
     ''' <summary>
-    ''' Keys 0..18 map to format labels, and the same index selects the icon in imageColor.
+    ''' Keys 0..18 map to format labels, and the same index selects the icon in ImageList3.
     ''' </summary>
-    Private imageIndex As Hashtable
+    Private imageIndex As New Hashtable
 
 
 #Region "Interface"
@@ -35,7 +35,7 @@ Partial Public Class main
 
                 ' From a worker thread, the call is re-posted to the UI thread with the same
                 ' argument and waits there. Exit Sub keeps the worker copy away from the controls.
-                Dim d As New changeStateDelegate(AddressOf changeStateMultiple)
+                Dim d As New ALLDELEGATE(AddressOf changeStateMultiple)
                 Dim params(0) As Object
                 params(0) = value
 
@@ -47,12 +47,12 @@ Partial Public Class main
 
             If value = True Then
                 'La condizione si e' verificata
-                main_toolbarStripType.Image = imageColor.Images(19)
-                main_toolbarStripType.Tag = "add"
+                ToolStripDropDownButton1.Image = ImageList3.Images(19)
+                ToolStripDropDownButton1.Tag = "add"
             Else
                 'La condizione non si e' verificata
-                main_toolbarStripType.Image = imageColor.Images(20)
-                main_toolbarStripType.Tag = "type"
+                ToolStripDropDownButton1.Image = ImageList3.Images(20)
+                ToolStripDropDownButton1.Tag = "type"
 
             End If
 
@@ -71,7 +71,7 @@ Partial Public Class main
 
                 ' This uses the same marshalling as changeStateMultiple, with both UIDs passed in
                 ' order.
-                Dim d As New changeUIDDelegate(AddressOf changeUid)
+                Dim d As New SUBDL(AddressOf changeUid)
                 Dim params(1) As Object
                 params(0) = oldUID
                 params(1) = newUID
@@ -84,9 +84,9 @@ Partial Public Class main
 
             ' Only the first row whose Tag equals oldUID is updated. If none matches, nothing
             ' changes.
-            For cont = 0 To main_listView.Items.Count - 1
-                If (oldUID = main_listView.Items(cont).Tag) = True Then
-                    main_listView.Items(cont).Tag = newUID
+            For cont = 0 To ListView1.Items.Count - 1
+                If (oldUID = ListView1.Items(cont).Tag) = True Then
+                    ListView1.Items(cont).Tag = newUID
                     Exit For
                 End If
             Next
@@ -119,22 +119,22 @@ Partial Public Class main
             End If
 
 
-            For x As Integer = 0 To main_listView.Items.Count - 1
+            For x As Integer = 0 To ListView1.Items.Count - 1
 
                 Dim width As Long = 0
 
                 ' Calculate starting location of embedded progress bar.
                 For y As Integer = 0 To 1
-                    width += main_listView.Columns(y).Width
+                    width += ListView1.Columns(y).Width
                 Next
 
                 ' Get location of ListView item.
-                Dim rect As Rectangle = main_listView.Items(x).Bounds
+                Dim rect As Rectangle = ListView1.Items(x).Bounds
 
                 ' Set width.
                 If pButtonProgress(x + 1) IsNot Nothing Then
 
-                    pButtonProgress(x + 1).SetBounds(CInt((width + 1)), rect.Y + 1, main_listView.Columns(2).Width - 2, rect.Height - 2) ' Resize bar if column width has been changed.
+                    pButtonProgress(x + 1).SetBounds(CInt((width + 1)), rect.Y + 1, ListView1.Columns(2).Width - 2, rect.Height - 2) ' Resize bar if column width has been changed.
 
                     ' A row whose top lies above y = 15 is treated as behind the header or
                     ' scrolled out, so its bar is hidden rather than drawn over the header.
@@ -206,7 +206,7 @@ Partial Public Class main
             lastFormat = DEFAULT_TITLE
         End If
 
-        main_txtURL.Text = lastFormat
+        urltextbox.Text = lastFormat
 
         'Chiavi integer
         val1 = readConfig.readValue(STRING_CONFIG, SIMULTANEOUS_DOWNLOAD, String.Empty) ' download simultanei
@@ -232,32 +232,32 @@ Partial Public Class main
 
         val1 = readConfig.readValue(STRING_CONFIG, TITLE_PROXY, String.Empty) ' proxy name
         If val1 = String.Empty Then
-            proxyName = DEFAULT_TITLE_PROXY ' default
+            gProxyName = DEFAULT_TITLE_PROXY ' default
         Else
-            proxyName = val1
+            gProxyName = val1
         End If
 
         val1 = readConfig.readValue(STRING_CONFIG, USERNAME_PROXY, String.Empty) ' proxy username
         If val1 = String.Empty Then
-            proxyUser = DEFAULT_USERNAME_PROXY ' default
+            gProxyUser = DEFAULT_USERNAME_PROXY ' default
         Else
-            proxyUser = val1
+            gProxyUser = val1
         End If
 
         'Chiavi booleane
         val1 = readConfig.readValue(STRING_CONFIG, IS_USING_PROXY, String.Empty) ' uso del proxy
         If val1 = String.Empty Then
-            isUsingProxy = False ' default
+            gUseProxy = False ' default
         ElseIf val1 = "TRUE" Then 'è l'unica opzione valida per l'uso di TRUE
-            isUsingProxy = True
+            gUseProxy = True
         Else
-            isUsingProxy = False 'default
+            gUseProxy = False 'default
         End If
 
 
 
         ' devo usarlo qui per reimpostare tutti i valori della struttura proxy_info
-        If isUsingProxy = True Then
+        If gUseProxy = True Then
             ' The downloader takes 1 or 0 here, not a Boolean. myDownloader must already exist,
             ' which is why main_Load creates it before calling loadConfiguration.
             myDownloader.isUsingProxy = 1
@@ -265,8 +265,8 @@ Partial Public Class main
             myDownloader.isUsingProxy = 0
         End If
 
-        myDownloader.proxyName = proxyName
-        myDownloader.proxyUser = proxyUser
+        myDownloader.proxyName = gProxyName
+        myDownloader.proxyUser = gProxyUser
 
 
         timeWait = 1
@@ -300,14 +300,14 @@ Partial Public Class main
 
     Private Sub main_onClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 
-        readConfig.writeValue(STRING_CONFIG_PATH, DOWNLOAD_PATH, downloadDir)
+        readConfig.writeValue(STRING_CONFIG_PATH, DOWNLOAD_PATH, savelocation)
         ' loadConfiguration reads these keys back at the next start. The proxy flag is written as
         ' "TRUE"/"FALSE" to match its exact comparison.
         readConfig.writeValue(STRING_CONFIG, SIMULTANEOUS_DOWNLOAD, simultaneousDownload.ToString.Trim) ' download simultanei
-        readConfig.writeValue(STRING_CONFIG, TITLE_PROXY, proxyName)
-        readConfig.writeValue(STRING_CONFIG, USERNAME_PROXY, proxyUser)
+        readConfig.writeValue(STRING_CONFIG, TITLE_PROXY, gProxyName)
+        readConfig.writeValue(STRING_CONFIG, USERNAME_PROXY, gProxyUser)
 
-        If isUsingProxy = True Then
+        If gUseProxy = True Then
             readConfig.writeValue(STRING_CONFIG, IS_USING_PROXY, "TRUE") ' uso del proxy
         Else
             readConfig.writeValue(STRING_CONFIG, IS_USING_PROXY, "FALSE") ' uso del proxy
@@ -371,7 +371,7 @@ Partial Public Class main
 
                         newItem.ShortcutKeyDisplayString = VALUE_RECENT_CONFIG
 
-                        main_toolbarStripType.DropDownItems.Add(newItem)
+                        ToolStripDropDownButton1.DropDownItems.Add(newItem)
 
                     End If
 
@@ -394,8 +394,8 @@ Partial Public Class main
         ' reading it back.
         readConfig.writeValue(STRING_CONFIG_THEME, VALUE_RECENT_USED, menuItem.Text)
 
-        main_toolbarStripType.Text = menuItem.Text 'aggiorno l'oggetto comboBox
-        main_toolbarStripType.Image = menuItem.Image
+        ToolStripDropDownButton1.Text = menuItem.Text 'aggiorno l'oggetto comboBox
+        ToolStripDropDownButton1.Image = menuItem.Image
 
         'Carico lo stato del progetto
         setMainLocalization()
@@ -404,46 +404,46 @@ Partial Public Class main
     End Sub
 
     ''' <summary>
-    ''' main_toolbarStripType.Text and main_format_Label3.Text are each assigned twice below. The
+    ''' ToolStripDropDownButton1.Text and urllabel.Text are each assigned twice below. The
     ''' later values, MENU_NAME and LABEL_FILENAME_FORMAT_TYPE, are the ones left.
     ''' </summary>
     Private Sub setMainLocalization()
         'Aggiorno la toolbar
-        main_toolbarStripType.Text = TEXT_AS
-        main_toolbarStripType.ToolTipText = TEXT_AS
+        ToolStripDropDownButton1.Text = TEXT_AS
+        ToolStripDropDownButton1.ToolTipText = TEXT_AS
 
-        main_toolbarStripOpenTextList.Text = TEXT_OPEN_FILE
-        main_toolbarStripOpenTextList.ToolTipText = TEXT_OPEN_FILE
+        btn_newdownload.Text = TEXT_OPEN_FILE
+        btn_newdownload.ToolTipText = TEXT_OPEN_FILE
 
-        main_toolbarStripStart.Text = TEXT_START
-        main_toolbarStripStart.ToolTipText = TEXT_START
+        btn_resume.Text = TEXT_START
+        btn_resume.ToolTipText = TEXT_START
 
-        main_toolbarStripCancel.Text = TEXT_CANCEL
-        main_toolbarStripCancel.ToolTipText = TEXT_CANCEL
+        btn_pause.Text = TEXT_CANCEL
+        btn_pause.ToolTipText = TEXT_CANCEL
 
-        main_toolbarStripAbout.Text = TEXT_ABOUT
-        main_toolbarStripAbout.ToolTipText = TEXT_ABOUT
+        btn_info.Text = TEXT_ABOUT
+        btn_info.ToolTipText = TEXT_ABOUT
 
         'Aggiorno la listview
-        main_button.Text = BUTTON
-        main_listView.Columns(0).Text = COLUMN_0
-        main_listView.Columns(1).Text = COLUMN_1
-        main_listView.Columns(2).Text = COLUMN_2
+        btn_download.Text = BUTTON
+        ListView1.Columns(0).Text = COLUMN_0
+        ListView1.Columns(1).Text = COLUMN_1
+        ListView1.Columns(2).Text = COLUMN_2
 
         ' aggiorno la finestra della formattazione 
-        main_format_txtFileName.Text = LABEL_FILENAME_FORMAT
-        main_format_cmdSearchPath.Text = BUTTON_SEARCH_PATH
-        main_format_Label3.Text = LABEL_TYPE
+        Label2.Text = LABEL_FILENAME_FORMAT
+        saveto.Text = BUTTON_SEARCH_PATH
+        urllabel.Text = LABEL_TYPE
 
         'Traduco il menu recenti
-        main_toolbarStripType.Text = MENU_NAME
-        main_toolbarStripOpenTextList.Text = MENU_NAME_OPEN_LIST
-        main_format_Label3.Text = LABEL_FILENAME_FORMAT_TYPE
+        ToolStripDropDownButton1.Text = MENU_NAME
+        btn_newdownload.Text = MENU_NAME_OPEN_LIST
+        urllabel.Text = LABEL_FILENAME_FORMAT_TYPE
 
         'Traduco la toolbar di proxydetection
-        main_toolbarStripProxy.Text = STRING_PROXY_DETECTED
+        btn_settings.Text = STRING_PROXY_DETECTED
 
-        main_lblRegistration.Text = LABEL_REGISTRATION
+        linkstatuslabel.Text = LABEL_REGISTRATION
 
     End Sub
 
@@ -472,12 +472,12 @@ Partial Public Class main
             'Setto il tema
             loadThemeConfiguration(lastTmp)
             'carico le risorse
-            main_toolbarStripType.Text = lastTmp.Substring(0, lastTmp.Length - 4)
+            ToolStripDropDownButton1.Text = lastTmp.Substring(0, lastTmp.Length - 4)
 
             If File.Exists(Application.StartupPath & "\theme\" & IMAGE) Then
-                main_toolbarStripType.Image = New Bitmap(Application.StartupPath & "\theme\" & IMAGE, True)
+                ToolStripDropDownButton1.Image = New Bitmap(Application.StartupPath & "\theme\" & IMAGE, True)
             Else
-                main_toolbarStripType.Image = New Bitmap(Application.StartupPath & DEFAULT_IMAGE_WRITING, True)
+                ToolStripDropDownButton1.Image = New Bitmap(Application.StartupPath & DEFAULT_IMAGE_WRITING, True)
             End If
 
             'Loading Theme Finished
@@ -486,7 +486,7 @@ Partial Public Class main
 
             ' Loading Configuration
             loadGlobalConfiguration()
-            main_txtFileName.Text = downloadDir
+            savetext.Text = savelocation
 
 
             'inizializzo il downloader
@@ -495,7 +495,7 @@ Partial Public Class main
             myDownloader.setLicenceKey(0, 0, 0, 0) ' chiave di licenza del componente
 
             'Caricamento indirizzi e dimensionamento array progressbar
-            ReDim fileURL(0)
+            ReDim TotalDownloads(0)
             ReDim pButtonProgress(0)
             ReDim fileMP3Name(0)
 
@@ -527,8 +527,8 @@ Partial Public Class main
             If Not checkRegistration() Then
                 showTrialInfo()
             Else
-                main_panel.Visible = False
-                main_format_Panel.Visible = False
+                linkstatuslabel.Visible = False
+                linkstatuslabel.Visible = False
                 IS_REGISTERED = True
 
             End If
@@ -536,8 +536,8 @@ Partial Public Class main
             loadImageForCombobox()
 
             'This, I'm launching up the browser manually.
-            main_Browser.Navigate(URLMAIN)
-            main_Browser.Update()
+            WebBrowser1.Navigate(URLMAIN)
+            WebBrowser1.Update()
 
         Catch e1 As Exception
             ' Any failure skips the remaining Load steps and only shows the message.
@@ -549,12 +549,12 @@ Partial Public Class main
     ' Caricamento immagini e stringhe nella combolist
     Private Sub loadImageForCombobox()
 
-        main_toolbarStripType.DropDownStyle = ComboBoxStyle.DropDownList
+        res.DropDownStyle = ComboBoxStyle.DropDownList
 
         ' Images are added in the same order as the imageIndex keys, so image i and label i
         ' describe the same format. Hashtable.Add throws on a duplicate key, so this method can
         ' fill imageIndex only once.
-        With imageColor.Images
+        With ImageList3.Images
 
             .Add(SystemIcons.Application)
             imageIndex.Add(0, "Adobe Flash Media File Type")
@@ -598,19 +598,19 @@ Partial Public Class main
 
         End With
 
-        main_toolbarStripType.MaxDropDownItems = 6
-        main_toolbarStripType.Items.Clear()
-        main_toolbarStripType.Text = String.Empty
+        res.MaxDropDownItems = 6
+        res.Items.Clear()
+        res.Text = String.Empty
 
         ' Items 0..18 follow the imageIndex keys, and the owner-draw handlers use e.Index as that
         ' key.
         For cont As Integer = 0 To 18
             ' Line breaks are removed so each format shows on one line.
             Dim nomeFormato As String = Join(Split(imageIndex.Item(cont), Environment.NewLine), "")
-            main_toolbarStripType.Items.Add(nomeFormato)
+            res.Items.Add(nomeFormato)
         Next
 
-        main_toolbarStripType.Text = lastFormat
+        res.Text = lastFormat
 
 
     End Sub
@@ -624,31 +624,31 @@ Partial Public Class main
             Dim testo As String = imageIndex.Item(e.Index)
             Dim testo2 As String = Join(Split(testo, Environment.NewLine), "")
 
-            Dim img As Image = imageColor.Images.Item(e.Index)
+            Dim img As Image = ImageList3.Images.Item(e.Index)
 
             Dim itemHeight As Single
 
             ' The height is the taller of image and text, plus 5%. A 16-pixel image and 14-pixel
             ' text give 16.8, stored as 17.
-            itemHeight = Math.Max(img.Height, e.Graphics.MeasureString(testo, main_toolbarStripType.Font).Height) * 1.05
+            itemHeight = Math.Max(img.Height, e.Graphics.MeasureString(testo, res.Font).Height) * 1.05
 
             ' Return the height we need for and item.
             e.ItemHeight = itemHeight
 
 
-            If main_toolbarStripType.DropDownStyle = ComboBoxStyle.DropDownList Then
+            If res.DropDownStyle = ComboBoxStyle.DropDownList Then
 
 
                 'Qui devo calcolare il testo della prima stringa cioè quella con solo il riferimento
 
-                main_toolbarStripType.ItemHeight = itemHeight
+                res.ItemHeight = itemHeight
             Else
                 ' Other styles size each item from the text with line breaks removed.
-                main_toolbarStripType.ItemHeight = e.Graphics.MeasureString(testo2, main_toolbarStripType.Font).Height * 1.05
+                res.ItemHeight = e.Graphics.MeasureString(testo2, res.Font).Height * 1.05
             End If
 
 
-            e.ItemWidth = main_toolbarStripType.Width
+            e.ItemWidth = res.Width
 
         Catch ex As Exception
 
@@ -677,20 +677,20 @@ Partial Public Class main
             Dim font2 As New Font("Tahoma", 8)
 
 
-            Dim img As Image = imageColor.Images.Item(e.Index)
+            Dim img As Image = ImageList3.Images.Item(e.Index)
 
             Dim itemHeight As Single
 
-            If main_toolbarStripType.DrawMode = DrawMode.OwnerDrawFixed Then
-                itemHeight = Math.Max(img.Height, e.Graphics.MeasureString(testo, main_toolbarStripType.Font).Height) * 1.05
-                main_toolbarStripType.ItemHeight = itemHeight
+            If res.DrawMode = DrawMode.OwnerDrawFixed Then
+                itemHeight = Math.Max(img.Height, e.Graphics.MeasureString(testo, res.Font).Height) * 1.05
+                res.ItemHeight = itemHeight
             End If
 
             Dim isHoovered As Boolean = selectedBool(e.State)
 
             g.FillRectangle(backBrush, e.Bounds)
 
-            Dim img2 As Image = imageColor.Images.Item(e.Index)
+            Dim img2 As Image = ImageList3.Images.Item(e.Index)
             ' The image is centred vertically. A 40-pixel row and a 16-pixel image put it 12
             ' pixels below the top.
             g.DrawImage(img2, 5, e.Bounds.Top + (e.Bounds.Height - img2.Height) \ 2)
@@ -930,25 +930,25 @@ Partial Public Class main
         Dim nPosition As Long
 
         Dim messaggio As String
-        Dim newVideo As video
+        Dim newVideo As videoCls
 
 
-        ' Videos use the same one-ahead layout. With fileURL holding only the empty slot 0,
+        ' Videos use the same one-ahead layout. With TotalDownloads holding only the empty slot 0,
         ' nPosition is 1, the array grows to upper bound 1, and the video is stored at index 1.
-        nPosition = fileURL.Length
-        prepareNewVideo()
-        ReDim Preserve fileURL(fileURL.Length)
+        nPosition = TotalDownloads.Length
+        getCurrentDownloads()
+        ReDim Preserve TotalDownloads(TotalDownloads.Length)
 
         'Carico l'url
-        messaggio = downloadDir & title & DOT & MP3
-        ' The path above joins downloadDir and title directly, so downloadDir must end with a path
+        messaggio = savelocation & title & DOT & MP3
+        ' The path above joins savelocation and title directly, so savelocation must end with a path
         ' separator.
         messaggio = prepareUrlForDisk(messaggio)
 
-        newVideo = New video
+        newVideo = New videoCls
         newVideo.addVideo(file, title, messaggio, originalURL)
 
-        fileURL(nPosition) = newVideo
+        TotalDownloads(nPosition) = newVideo
 
     End Sub
 

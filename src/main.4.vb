@@ -11,17 +11,6 @@ Partial Public Class main
     Private qc As Boolean
     Private qe As Boolean '// checkFinished
 
-    '// Progress Bars
-    Private qf() As q
-
-    Private ql As Interfaces.IScript
-
-    ''' <summary>
-    ''' qn colors bars for rows shown with images 3 and 4, and qo colors in-progress and completed
-    ''' rows.
-    ''' </summary>
-    Private qn As Color
-    Private qo As Color
 
     ''' <summary>
     ''' Returns False on every path; the text comes back only through returnLink.
@@ -85,12 +74,12 @@ Partial Public Class main
         mlinkpageOriginal = psUrl
 
         mlinkpageOriginal = jt(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200")
-        mLink = jt(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+        mLink = getStringBetween(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
         ' When the first extraction is empty, the marker is appended and extraction is tried once
         ' more.
         If mLink = String.Empty Then
             mlinkpageOriginal = mlinkpageOriginal + "\200\200\200\201\200"
-            mLink = jt(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+            mLink = getStringBetween(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
         End If
 
         mLinkTemp = "\200\200\200\201\200" + mLink
@@ -100,18 +89,18 @@ Partial Public Class main
         pos = InStr(mLinkInsideFrame, "\200\200\200L\200")
 
         ' pos decides where the title is read from. The page at psUrl is fetched again when the
-        ' marker was found; otherwise fk(psUrl) is used.
+        ' marker was found; otherwise downloadURLSource(psUrl) is used.
         If pos > 0 Then
             ret = sendHttprequestYoutube(psUrl, mLinkInsideFrame)
             returnLink = qt(mLinkInsideFrame)
-            intitle = jt(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
+            intitle = getStringBetween(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
             intitle = jt(intitle, "\200\200\200\201\200", String.Empty)
             intitle = jt(intitle, "\200\200\200a\201\200\200", String.Empty)
             intitle = Trim(intitle)
         Else
             returnLink = qt(mLinkInsideFrame)
-            mLinkInsideFrame = fk(psUrl)
-            intitle = jt(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
+            mLinkInsideFrame = downloadURLSource(psUrl)
+            intitle = getStringBetween(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
             intitle = jt(intitle, "\200\200\200\201\200", String.Empty)
             intitle = jt(intitle, "\200\200\200a\201\200\200", String.Empty)
             intitle = jt(intitle, "\200\200\200\201", " of ")
@@ -147,7 +136,7 @@ Partial Public Class main
         Dim linkarray() As String
         Dim mText As String
         Dim qualityStep As Integer
-        mText = jt(e, "file=  ", "\200\200\200\201\200", 1, True)
+        mText = getStringBetween(e, "file=  ", "\200\200\200\201\200", 1, True)
         mText = jt(mText)
         qualityStep = 0
 
@@ -158,13 +147,13 @@ Partial Public Class main
         ' used.
         If UBound(linkarray) > 0 Then
             mLink = "\200\200\200\201\200" + linkarray(0)
-            mL = jt(mLink, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+            mL = getStringBetween(mLink, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
         Else
             mLink = "\200\200\200\201\200" + mText
-            mL = jt(mLink, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+            mL = getStringBetween(mLink, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
         End If
 
-        mText = jt(e, "flv[O  ", "\200\200\200\201\200", 1, True)
+        mText = getStringBetween(e, "flv[O  ", "\200\200\200\201\200", 1, True)
         linkarray = Split(mText, "\200\206")
 
         If UBound(linkarray) > 0 Then
@@ -177,13 +166,13 @@ Partial Public Class main
             mLink = "\200\200\200\201\200" + mText + "\200\200\200\201\200"
         End If
 
-        outputlink = jt(mLink, "\200\200\200\201\200" + mL + "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
+        outputlink = getStringBetween(mLink, "\200\200\200\201\200" + mL + "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
 
         Return outputlink
 
     End Function
 
-    Private Sub qt(ByVal psLink As String, ByVal psVideoSource As String, ByVal psTitle As String, ByRef poDownload As d)
+    Private Sub queueDownload(ByVal psLink As String, ByVal psVideoSource As String, ByVal psTitle As String, ByRef poDownload As videoCls)
         Try
 
             Dim olvi As ListViewItem
@@ -195,15 +184,15 @@ Partial Public Class main
 
                 ' Invoke runs this same method on the UI thread and waits for it. Both the inner
                 ' and the outer call clear qc in Finally.
-                Dim dlg As New am(AddressOf qt)
+                Dim dlg As New SUBDL1(AddressOf queueDownload)
                 Me.Invoke(dlg, New Object() {psLink, psVideoSource, psTitle, poDownload})
 
             Else
                 olvi = New ListViewItem
-                olvi.Text = poDownload.az
+                olvi.Text = poDownload.videoName
                 ' Rows are found later by comparing Tag with bf, so bf must differ between
                 ' entries.
-                olvi.Tag = poDownload.bf
+                olvi.Tag = poDownload.ItemID
                 olvi.ImageIndex = 3
 
                 olvi2 = New ListViewItem.ListViewSubItem
@@ -218,10 +207,12 @@ Partial Public Class main
                 olvi4.Text = String.Empty
                 olvi.SubItems.Add(olvi4)
 
-                lst_downloads.Items.Add(olvi)
+                ListView1.Items.Add(olvi)
+                AddHandler poDownload.progressChanged, AddressOf setInProgressStatus
+                AddHandler poDownload.downloadDone, AddressOf doDownloadingDivx
 
                 Application.DoEvents()
-                Me.ListView_AddProgressBar(lst_downloads, olvi.Index, 2)
+                Me.ListView_AddProgressBar(ListView1, olvi.Index, 2)
 
             End If
         Catch ex As Exception
@@ -234,60 +225,60 @@ Partial Public Class main
     Private Sub qt(ByVal psUserId As String, ByVal psVideoUrl As String, ByVal psTitle As String)
         Dim mstatus As String
 
-        mstatus = fu(r.kq(84119048), r.kq(84119094), String.Empty)
-        ' The report is sent only when the status read back is exactly "releaseserver", and fk's
+        mstatus = readConfig.readValue(r.kq(84119048), r.kq(84119094), String.Empty)
+        ' The report is sent only when the status read back is exactly "releaseserver", and downloadURLSource's
         ' result is discarded.
         If mstatus = "releaseserver" Then
 
-            fk(r.kq(84118995) & psVideoUrl & "&userID=" & psUserId)
+            downloadURLSource(r.kq(84118995) & psVideoUrl & "&userID=" & psUserId)
         End If
     End Sub
 
-    Private Function ys(ByVal psVideoId As String) As Boolean
+    Private Function isURLinDownloadList(ByVal psVideoId As String) As Boolean
 
         On Error Resume Next
         Dim n As Integer
-        ys = False
+        isURLinDownloadList = False
 
-        For n = 0 To fa.Length - 1
-            If fa(n) IsNot Nothing Then
+        For n = 0 To TotalDownloads.Length - 1
+            If TotalDownloads(n) IsNot Nothing Then
                 ' Only an entry with the same id and bm False counts; empty slots are skipped.
-                If fa(n).ay = psVideoId And Not fa(n).bm Then
-                    ys = True
+                If TotalDownloads(n).ay = psVideoId And Not TotalDownloads(n).bm Then
+                    isURLinDownloadList = True
                     Exit For
                 End If
             End If
         Next
     End Function
 
-    Private Sub qt(ByVal psVideoId As String, ByVal piStateImage As Integer, ByVal psState As String, ByVal psProgress As String, ByVal plProgressValue As Long, ByVal poColor As Color, ByVal psInfo As String)
+    Private Sub adaptStatus(ByVal psVideoId As String, ByVal piStateImage As Integer, ByVal psState As String, ByVal psProgress As String, ByVal plProgressValue As Long, ByVal poColor As Color, ByVal psInfo As String)
         Dim n As Integer, mIndex As Integer
         If Me.InvokeRequired Then
-            Dim dlg As New ao(AddressOf qt)
+            Dim dlg As New UPDATEU(AddressOf adaptStatus)
             Me.Invoke(dlg, New Object() {psVideoId, piStateImage, psState, psProgress, plProgressValue, poColor, psInfo})
             Return
         End If
 
-        For n = 0 To Me.lst_downloads.Items.Count - 1
-            If lst_downloads.Items(n).Tag = psVideoId Then
+        For n = 0 To Me.ListView1.Items.Count - 1
+            If ListView1.Items(n).Tag = psVideoId Then
 
                 ' When state, progress text, image and info all match, nothing is written, not
                 ' even the bar, so repeated passes leave an unchanged row alone.
-                If lst_downloads.Items(n).SubItems(1).Text = psState And lst_downloads.Items(n).SubItems(2).Text = psProgress And lst_downloads.Items(n).ImageIndex = piStateImage And lst_downloads.Items(n).SubItems(3).Text = psInfo Then
+                If ListView1.Items(n).SubItems(1).Text = psState And ListView1.Items(n).SubItems(2).Text = psProgress And ListView1.Items(n).ImageIndex = piStateImage And ListView1.Items(n).SubItems(3).Text = psInfo Then
                     Exit For
                 End If
-                lst_downloads.Items(n).ImageIndex = piStateImage
-                lst_downloads.Items(n).SubItems(1).Text = psState
-                lst_downloads.Items(n).SubItems(2).Text = psProgress
-                lst_downloads.Items(n).SubItems(3).Text = psInfo
+                ListView1.Items(n).ImageIndex = piStateImage
+                ListView1.Items(n).SubItems(1).Text = psState
+                ListView1.Items(n).SubItems(2).Text = psProgress
+                ListView1.Items(n).SubItems(3).Text = psInfo
 
                 ' Bar slot n + 1 belongs to list row n. Slot 0 is never paired with a row, which
-                ' is why rc leaves qf with one empty slot.
-                If mIndex <= qf.Length Then
-                    If qf(n + 1) IsNot Nothing Then
+                ' is why rc leaves pButtonProgress with one empty slot.
+                If mIndex <= pButtonProgress.Length Then
+                    If pButtonProgress(n + 1) IsNot Nothing Then
 
-                        qf(n + 1).BarColor = poColor
-                        qf(n + 1).Value = CInt(plProgressValue)
+                        pButtonProgress(n + 1).BarColor = poColor
+                        pButtonProgress(n + 1).Value = CInt(plProgressValue)
                     End If
 
                 End If
@@ -301,24 +292,24 @@ Partial Public Class main
         Dim mindex As Integer
         Try
             ' Bars are not moved when a row goes away. From the removed row's slot onward each bar
-            ' copies the color and value of the next one, then the last bar is disposed and qf
+            ' copies the color and value of the next one, then the last bar is disposed and pButtonProgress
             ' shrinks by one. Example: slots 0..3 serve rows 0..2; removing row 1 copies slot 3
             ' into slot 2 and drops slot 3.
-            For n = piIndex + 1 To (qf.Length - 2)
+            For n = piIndex + 1 To (pButtonProgress.Length - 2)
 
-                If qf(n) IsNot Nothing Then
-                    qf(n).BarColor = qf(n + 1).CurrentColor
-                    qf(n).Value = qf(n + 1).Value
+                If pButtonProgress(n) IsNot Nothing Then
+                    pButtonProgress(n).BarColor = pButtonProgress(n + 1).CurrentColor
+                    pButtonProgress(n).Value = pButtonProgress(n + 1).Value
                 End If
 
             Next
-            mindex = qf.Length
+            mindex = pButtonProgress.Length
             mindex = mindex - 1
-            If qf(mindex) IsNot Nothing Then
-                qf(mindex).Dispose()
-                qf(mindex) = Nothing
+            If pButtonProgress(mindex) IsNot Nothing Then
+                pButtonProgress(mindex).Dispose()
+                pButtonProgress(mindex) = Nothing
             End If
-            ReDim Preserve qf(mindex - 1)
+            ReDim Preserve pButtonProgress(mindex - 1)
 
         Catch ex As Exception
         End Try
@@ -341,27 +332,27 @@ Partial Public Class main
                 Exit Sub
             End If
 
-            ' rd raises qc while it grows fa and adds the row, so no pass runs over an entry that
+            ' rd raises qc while it grows TotalDownloads and adds the row, so no pass runs over an entry that
             ' is only half added.
             If qc Then
                 Exit Sub
             End If
             qe = True
-            lbl_active_downloads_number.Text = lst_downloads.Items.Count.ToString + " of " + gl
+            qd.Text = ListView1.Items.Count.ToString + " of " + gl
             ''Check which downloads have been completed
 1:
 
             If qc Then Exit Sub
-            For n = 0 To fa.Length - 1
+            For n = 0 To TotalDownloads.Length - 1
                 If qc Then Exit Sub
-                If fa(n) IsNot Nothing Then
-                    If fa(n).bm And fa(n).bn = False Then
+                If TotalDownloads(n) IsNot Nothing Then
+                    If TotalDownloads(n).bm And TotalDownloads(n).bn = False Then
                         Dim m2 As Integer
-                        For m2 = 0 To lst_downloads.Items.Count - 1
-                            If fa(n).bf = lst_downloads.Items(m2).Tag Then
+                        For m2 = 0 To ListView1.Items.Count - 1
+                            If TotalDownloads(n).ItemID = ListView1.Items(m2).Tag Then
 
-                                lst_downloads.Items(m2).Remove()
-                                fa(n).bn = True
+                                ListView1.Items(m2).Remove()
+                                TotalDownloads(n).bn = True
 
                                 qt(m2) ''Remove the progress bar for this item
                                 ' Removing a row shifts every later row index and bar slot, so the
@@ -376,10 +367,10 @@ Partial Public Class main
             If qc Then Exit Sub
             ''As we are downloading files in a simultaneous way we check for the file limit
             mcounter = 0
-            For n = 0 To fa.Length - 1
+            For n = 0 To TotalDownloads.Length - 1
                 If qc Then Exit Sub
-                If fa(n) IsNot Nothing Then
-                    If fa(n).br = 1 Then
+                If TotalDownloads(n) IsNot Nothing Then
+                    If TotalDownloads(n).downloadStatus = 1 Then
                         mcounter = mcounter + 1
                     End If
                 End If
@@ -388,24 +379,24 @@ Partial Public Class main
             If qc Then Exit Sub
 
             mindex = 0
-            For n = 0 To fa.Length - 1
+            For n = 0 To TotalDownloads.Length - 1
                 If qc Then Exit Sub
-                If fa(n) IsNot Nothing Then
-                    If fa(n).bc = 1 And fa(n).bd = False Then
+                If TotalDownloads(n) IsNot Nothing Then
+                    If TotalDownloads(n).StatusVariable = 1 And TotalDownloads(n).bd = False Then
                         mindex = mindex + 1
                     End If
                 End If
             Next
             If qc Then Exit Sub
             ''If the number of files in waiting state is lower we set as waiting state the first starting state file
-            If mindex < fb Then
+            If mindex < simultaneousDownload Then
                 ' Only the first entry in state 0 is advanced each pass, even when several slots
                 ' are free.
-                For n = 0 To fa.Length - 1
+                For n = 0 To TotalDownloads.Length - 1
                     If qc Then Exit Sub
-                    If fa(n) IsNot Nothing Then
-                        If fa(n).bc = 0 And fa(n).bd = False Then
-                            fa(n).cb()
+                    If TotalDownloads(n) IsNot Nothing Then
+                        If TotalDownloads(n).StatusVariable = 0 And TotalDownloads(n).bd = False Then
+                            TotalDownloads(n).cb()
                             Exit For
                         End If
                     End If
@@ -414,39 +405,39 @@ Partial Public Class main
 
             If qc Then Exit Sub
 
-            For n = 0 To fa.Length - 1
+            For n = 0 To TotalDownloads.Length - 1
                 If qc Then Exit Sub
-                If fa(n) IsNot Nothing Then
-                    If fa(n).bo Then
+                If TotalDownloads(n) IsNot Nothing Then
+                    If TotalDownloads(n).isCanceled Then
                         Continue For
                     End If
                     Dim m2 As Integer
-                    If fa(n).bn = False Then
+                    If TotalDownloads(n).bn = False Then
 
                         mreceived = 0
                         mbyteRead = 0
                         mpercentage = 0
                         mfilesize = 0
                         m2 = 0
-                        For m2 = 0 To lst_downloads.Items.Count - 1
+                        For m2 = 0 To ListView1.Items.Count - 1
                             If qc Then Exit Sub
-                            If fa(n).bf = lst_downloads.Items(m2).Tag Then
+                            If TotalDownloads(n).ItemID = ListView1.Items(m2).Tag Then
 
-                                If fa(n).bc = 2 Then
-                                    If fa(n).br = 2 Then
+                                If TotalDownloads(n).StatusVariable = 2 Then
+                                    If TotalDownloads(n).downloadStatus = 2 Then
                                         ' When bz is set, the path is refreshed from
                                         ' downloadClient before the size check, so the size is
                                         ' read from the current file.
-                                        If fa(n).bz Then
-                                            fa(n).ba = fa(n).downloadClient.co
+                                        If TotalDownloads(n).bz Then
+                                            TotalDownloads(n).savePath = TotalDownloads(n).downloadClient.co
                                         End If
 
                                         ' A missing file is given 1024 bytes, the smallest size
                                         ' that passes the check below, so it is reported as
                                         ' finished instead of deleted.
                                         mcount = 0
-                                        If File.Exists(fa(n).ba) Then
-                                            mfile = New FileInfo(fa(n).ba)
+                                        If File.Exists(TotalDownloads(n).savePath) Then
+                                            mfile = New FileInfo(TotalDownloads(n).savePath)
                                             mcount = mfile.Length
                                         Else
                                             mcount = 1024
@@ -456,45 +447,45 @@ Partial Public Class main
                                         ' in state 11. A 1024-byte file is kept and ends in state
                                         ' 10.
                                         If mcount < 1024 Then ''Deleting corrupted video files 
-                                            fa(n).bc = 6
-                                            File.Delete(fa(n).ba)
-                                            qt(fa(n).bf, 4, r.kq(84118931), r.kq(84118916), 0, qn, String.Empty)
-                                            fa(n).bc = 11
+                                            TotalDownloads(n).StatusVariable = 6
+                                            File.Delete(TotalDownloads(n).savePath)
+                                            adaptStatus(TotalDownloads(n).ItemID, 4, r.kq(84118931), r.kq(84118916), 0, divxProgressColor, String.Empty)
+                                            TotalDownloads(n).StatusVariable = 11
                                         Else
-                                            qt(fa(n).bf, 2, gn, r.kq(84118916), 100, qo, String.Empty)
-                                            fa(n).bc = 10
+                                            adaptStatus(TotalDownloads(n).ItemID, 2, gn, r.kq(84118916), 100, inProgressColor, String.Empty)
+                                            TotalDownloads(n).StatusVariable = 10
                                         End If
 
-                                    ElseIf fa(n).br = 1 Then
+                                    ElseIf TotalDownloads(n).downloadStatus = 1 Then
 
-                                        qt(fa(n).bf, 1, go & " of " & fa(n).bv & r.kq(84118960), fa(n).bw.ToString & r.kq(84118973), fa(n).bw.ToString, qo, "info: do a right click on an item of link list to see available options")
+                                        adaptStatus(TotalDownloads(n).ItemID, 1, go & " of " & TotalDownloads(n).bv & r.kq(84118960), TotalDownloads(n).downloadProgress.ToString & r.kq(84118973), TotalDownloads(n).downloadProgress.ToString, inProgressColor, "info: do a right click on an item of link list to see available options")
 
                                     Else
-                                        qt(fa(n).bf, 3, gq, String.Empty, 100, qn, String.Empty)
+                                        adaptStatus(TotalDownloads(n).ItemID, 3, gq, String.Empty, 100, divxProgressColor, String.Empty)
 
                                     End If
 
                                     ' At most one entry starts per pass. The Return ends the pass
                                     ' right after ci, and Finally still clears qe.
-                                    If mcounter < fc AndAlso (fa(n).br = 0 And Not c.xd().yk.Visible) Then
-                                        fa(n).br = 1
-                                        fa(n).ci()
+                                    If mcounter < simultaneousDownload AndAlso (TotalDownloads(n).downloadStatus = 0 And Not My.Forms.ManualURL.Visible) Then
+                                        TotalDownloads(n).downloadStatus = 1
+                                        TotalDownloads(n).ci()
                                         Return
                                     End If
                                     ' File.Move throws when the destination exists. The outer
                                     ' Catch then ends the whole pass, and bp stays set so the
                                     ' rename is tried again on the next pass.
-                                    If fa(n).bp Then
-                                        File.Move(fa(n).ba, fa(n).bq)
-                                        fa(n).ba = fa(n).bq
-                                        fa(n).bp = False
+                                    If TotalDownloads(n).bp Then
+                                        File.Move(TotalDownloads(n).savePath, TotalDownloads(n).bq)
+                                        TotalDownloads(n).savePath = TotalDownloads(n).bq
+                                        TotalDownloads(n).bp = False
                                     End If
-                                ElseIf fa(n).bc = 6 Then
-                                    fa(n).be = gr
-                                    fa(n).bd = True
-                                    fa(n).bc = 6
+                                ElseIf TotalDownloads(n).StatusVariable = 6 Then
+                                    TotalDownloads(n).be = gr
+                                    TotalDownloads(n).bd = True
+                                    TotalDownloads(n).StatusVariable = 6
 
-                                    qt((m2), 4, fa(n).be, 0, 0, qn, String.Empty)
+                                    adaptStatus(TotalDownloads(n).ItemID, 4, TotalDownloads(n).be, 0, 0, divxProgressColor, String.Empty)
                                 End If
 
                             End If
@@ -583,7 +574,7 @@ Partial Public Class main
             ' throw.
             If LCase(Mid(mclipboard, 1, 4)) = "http" Or LCase(Mid(mclipboard, 1, 3)) = "www" Then
 
-                txt_address.Text = mclipboard
+                urltextbox.Text = mclipboard
             End If
 
         End If
@@ -595,24 +586,24 @@ ExitHandler:
     Private Sub rc()
         On Error Resume Next
         Dim n As Integer
-        For n = 0 To qf.Length - 1
-            If qf(n) IsNot Nothing Then
-                qf(n).Dispose()
-                qf(n) = Nothing
+        For n = 0 To pButtonProgress.Length - 1
+            If pButtonProgress(n) IsNot Nothing Then
+                pButtonProgress(n).Dispose()
+                pButtonProgress(n) = Nothing
             End If
         Next
         ' Each array is left with one empty slot. This matches the slot-0 offset for bars and the
-        ' spare last slot rd fills in fa.
-        ReDim qf(0)
+        ' spare last slot rd fills in TotalDownloads.
+        ReDim pButtonProgress(0)
 
-        For n = 0 To fa.Length - 1
-            If fa(n) IsNot Nothing Then
-                fa(n).ce()
+        For n = 0 To TotalDownloads.Length - 1
+            If TotalDownloads(n) IsNot Nothing Then
+                TotalDownloads(n).cancelDownload()
             End If
         Next
-        ReDim fa(0)
+        ReDim TotalDownloads(0)
 
-        lst_downloads.Items.Clear()
+        ListView1.Items.Clear()
 
     End Sub
 
@@ -621,21 +612,21 @@ ExitHandler:
 
     End Sub
 
-    Private Sub rd()
+    Friend Sub rd()
         Dim n As Integer
 
         Dim mFilename As String
         Dim mtitle As String
         Dim mvideosource As String
-        Dim mclsDownloadPopulate As d
+        Dim mclsDownloadPopulate As videoCls
         Dim myfilesize As Long
         Try
             changeStateMultiple(False)
-            For n = 0 To fh.Length - 1
+            For n = 0 To ManualDownload.Length - 1
 
-                ' Without fg, the 21st link (index 20) stops the loop with a message. Links before
+                ' Without IS_REGISTERED, the 21st link (index 20) stops the loop with a message. Links before
                 ' it are already queued, and Finally still calls changeStateMultiple(True).
-                If fg = False Then
+                If IS_REGISTERED = False Then
                     If n = 20 Then
 
                         MsgBox(hc, MsgBoxStyle.Exclamation, r.kq(84120918))
@@ -643,51 +634,51 @@ ExitHandler:
                     End If
                 End If
 
-                If InStr(LCase(fh(n).ToLower), LCase("youtu.be/")) > 0 Then
-                    fk("youtu.be/")
+                If InStr(LCase(ManualDownload(n).ToLower), LCase("youtu.be/")) > 0 Then
+                    downloadURLSource("youtu.be/")
                 End If
-                If InStr(LCase(fh(n).ToLower), LCase("www.youtube.com")) > 0 Then
-                    fk("www.youtube.com")
+                If InStr(LCase(ManualDownload(n).ToLower), LCase("www.youtube.com")) > 0 Then
+                    downloadURLSource("www.youtube.com")
                 End If
-                If InStr(LCase(fh(n).ToLower), LCase("www.in.")) > 0 Then
-                    fk("yatube")
+                If InStr(LCase(ManualDownload(n).ToLower), LCase("www.in.")) > 0 Then
+                    downloadURLSource("yatube")
                 End If
-                If InStr(LCase(fh(n).ToLower), LCase("pornotube.com")) > 0 Then
-                    fk("pornotube.com")
+                If InStr(LCase(ManualDownload(n).ToLower), LCase("pornotube.com")) > 0 Then
+                    downloadURLSource("pornotube.com")
                 End If
-                If InStr(LCase(fh(n).ToLower), LCase("xvideos.com")) > 0 Then
-                    fk("xvideos.com")
+                If InStr(LCase(ManualDownload(n).ToLower), LCase("xvideos.com")) > 0 Then
+                    downloadURLSource("xvideos.com")
                 End If
-                If InStr(LCase(fh(n).ToLower), LCase("yahoo.co")) > 0 Then
-                    fh(n) = r.kq(84118467) & fh(n).ToLower
+                If InStr(LCase(ManualDownload(n).ToLower), LCase("yahoo.co")) > 0 Then
+                    ManualDownload(n) = r.kq(84118467) & ManualDownload(n).ToLower
                 End If
-                If InStr(LCase(fh(n).ToLower), LCase("video.google.")) > 0 Then
-                    fk("video.google.")
+                If InStr(LCase(ManualDownload(n).ToLower), LCase("video.google.")) > 0 Then
+                    downloadURLSource("video.google.")
                 End If
-                If InStr(LCase(fh(n).ToLower), LCase("metacafe.com")) > 0 Then
-                    fk("metacafe.com")
+                If InStr(LCase(ManualDownload(n).ToLower), LCase("metacafe.com")) > 0 Then
+                    downloadURLSource("metacafe.com")
                 End If
 
                 mFilename = String.Empty
 
-                If qt(fh(n), mFilename) Then
+                If scriptExists(ManualDownload(n), mFilename) Then
 
-                    If qu(mFilename) Then
+                    If compileScript(mFilename) Then
                         mvideosource = String.Empty
                         mtitle = String.Empty
-                        If ql IsNot Nothing Then
-                            ql.getDownloadLink(fh(n), mtitle, mvideosource)
+                        If siteScript IsNot Nothing Then
+                            siteScript.getDownloadLink(ManualDownload(n), mtitle, mvideosource)
 
                             qc = True
-                            ' The new entry takes fa's last slot and fa then grows by one, so an
-                            ' empty slot stays at the end. Example: after rc, fa has one empty
-                            ' slot 0; the entry goes there and fa grows to two slots.
-                            myfilesize = fa.Length - 1
-                            xp()
+                            ' The new entry takes TotalDownloads's last slot and TotalDownloads then grows by one, so an
+                            ' empty slot stays at the end. Example: after rc, TotalDownloads has one empty
+                            ' slot 0; the entry goes there and TotalDownloads grows to two slots.
+                            myfilesize = TotalDownloads.Length - 1
+                            getCurrentDownloads()
 
-                            mclsDownloadPopulate = New d
+                            mclsDownloadPopulate = New videoCls
 
-                            mvideosource = fk(mvideosource, "\200")
+                            mvideosource = downloadURLSource(mvideosource, "\200")
                             ' The text is cut to 255 characters first and trimmed after, and the
                             ' fixed name is used if nothing is left.
                             If mvideosource.Length > 255 Then
@@ -696,13 +687,13 @@ ExitHandler:
                             mvideosource = mvideosource.Trim()
                             If mvideosource.Length = 0 Then mvideosource = "demosubmit.flv"
 
-                            mclsDownloadPopulate.cb(mtitle, mvideosource, i.ex & mvideosource & "", fh(n))
+                            mclsDownloadPopulate.createVideoInfo(mtitle, mvideosource, savelocation & mvideosource & "", ManualDownload(n))
 
-                            ReDim Preserve fa(fa.Length)
-                            fa(myfilesize) = mclsDownloadPopulate
-                            fa(myfilesize).bo = False
+                            ReDim Preserve TotalDownloads(TotalDownloads.Length)
+                            TotalDownloads(myfilesize) = mclsDownloadPopulate
+                            TotalDownloads(myfilesize).isCanceled = False
 
-                            qt(fh(n), mvideosource, mtitle, fa(myfilesize))
+                            queueDownload(ManualDownload(n), mvideosource, mtitle, TotalDownloads(myfilesize))
 
                             qc = False
                         End If
@@ -712,7 +703,7 @@ ExitHandler:
                 Else
                     Application.DoEvents()
                     Thread.Sleep(100)
-                    myDownloader.getVideoLinkAsync(fh(n))
+                    myDownloader.getVideoLinkAsync(ManualDownload(n))
 
                 End If
 
@@ -727,7 +718,7 @@ ExitHandler:
     End Sub
 
     Private Sub qy(ByVal sender As Object, ByVal e As EventArgs)
-        c.xd().yi.Show()
+        My.Forms.main.Show()
     End Sub
 
     Public Sub hostShowMessage(ByVal Message As String) Implements Interfaces.IHost.hostShowMessage

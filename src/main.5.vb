@@ -110,14 +110,14 @@ Partial Public Class main
     End Function
 
     Private Sub becomeVIP(ByVal sender As Object, ByVal e As EventArgs)
-        VIP_Form.Show()
+        Purchase.Show()
     End Sub
 
     Public Sub retrieveFormat() Implements Interfaces.IHost.retrieveFormat
-        If LinkFormatCB.Text = lblAuto Then
-            LinkFormatCB.Text = eAutomatic
+        If res.Text = lblAuto Then
+            res.Text = eAutomatic
         End If
-        DownloadQuality = LinkFormatCB.Text
+        DownloadQuality = res.Text
 
         Dim strHeight As String
         Dim strChannels As String
@@ -181,15 +181,15 @@ Partial Public Class main
 
         ' These per-format settings are read after the preset and override it only where they are
         ' non-empty.
-        strVideoCodec = readSetting(LinkFormatCB.Text & programSettings, keyVideoCodec, String.Empty)
-        strVideoBitrate = readSetting(LinkFormatCB.Text & programSettings, keyVideoBitrate, String.Empty)
-        strAudioBitrate = readSetting(LinkFormatCB.Text & programSettings, keyAudioBitrate, String.Empty)
-        strFrameRate = readSetting(LinkFormatCB.Text & programSettings, keyFrameRate, String.Empty)
-        strWidth = readSetting(LinkFormatCB.Text & programSettings, keyWidth, String.Empty)
-        strAudioCodec = readSetting(LinkFormatCB.Text & programSettings, keyAudioCodec, String.Empty)
-        strSampleRate = readSetting(LinkFormatCB.Text & programSettings, keySampleRate, String.Empty)
-        strChannels = readSetting(LinkFormatCB.Text & programSettings, keyAudioChannels, String.Empty)
-        strHeight = readSetting(LinkFormatCB.Text & programSettings, keyHeight, String.Empty)
+        strVideoCodec = readConfig.readValue(res.Text & programSettings, keyVideoCodec, String.Empty)
+        strVideoBitrate = readConfig.readValue(res.Text & programSettings, keyVideoBitrate, String.Empty)
+        strAudioBitrate = readConfig.readValue(res.Text & programSettings, keyAudioBitrate, String.Empty)
+        strFrameRate = readConfig.readValue(res.Text & programSettings, keyFrameRate, String.Empty)
+        strWidth = readConfig.readValue(res.Text & programSettings, keyWidth, String.Empty)
+        strAudioCodec = readConfig.readValue(res.Text & programSettings, keyAudioCodec, String.Empty)
+        strSampleRate = readConfig.readValue(res.Text & programSettings, keySampleRate, String.Empty)
+        strChannels = readConfig.readValue(res.Text & programSettings, keyAudioChannels, String.Empty)
+        strHeight = readConfig.readValue(res.Text & programSettings, keyHeight, String.Empty)
 
         If strVideoCodec <> String.Empty Then
             videoCodec = strVideoCodec
@@ -228,18 +228,18 @@ Partial Public Class main
         If strHeight <> String.Empty Then
             videoHeight = CLng(Val(strHeight))
         End If
-        putStringBetween(programSettings, cmbFormat, LinkFormatCB.Text)
+        readConfig.writeValue(programSettings, cmbFormat, res.Text)
     End Sub
 
     Private Sub Editinfo(ByVal sender As Object, ByVal e As EventArgs)
-        If DownloadListview.SelectedItems Is Nothing Then Exit Sub
-        If DownloadListview.SelectedItems.Count = 0 Then Exit Sub
+        If ListView1.SelectedItems Is Nothing Then Exit Sub
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
 
         For cont As Integer = 0 To TotalDownloads.Length - 1
             If Not (TotalDownloads(cont) Is Nothing) Then
                 ' Only the first selected item is used. There is no Exit For, so every entry with
                 ' that ItemID opens the dialog.
-                If TotalDownloads(cont).ItemID = DownloadListview.SelectedItems.Item(0).Tag Then
+                If TotalDownloads(cont).ItemID = ListView1.SelectedItems.Item(0).Tag Then
                     alterDownload.txtfname.Text = TotalDownloads(cont).videoName
                     alterDownload.TextBox1.Text = TotalDownloads(cont).downloadLink
                     alterDownload.ShowDialog()
@@ -249,20 +249,20 @@ Partial Public Class main
     End Sub
 
     Private Sub SetGlobalProxy(ByVal sender As Object, ByVal e As EventArgs)
-        GlobalProxy.Show()
+        PAram.Show()
     End Sub
 
     Private Sub ShowUnhandlerClipboardURLs(ByVal sender As Object, ByVal e As EventArgs)
-        If DownloadListview.SelectedItems Is Nothing Then Exit Sub
-        If DownloadListview.SelectedItems.Count = 0 Then Exit Sub
+        If ListView1.SelectedItems Is Nothing Then Exit Sub
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
 
         For cont As Integer = 0 To TotalDownloads.Length - 1
             If Not (TotalDownloads(cont) Is Nothing) Then
-                If TotalDownloads(cont).ItemID = DownloadListview.SelectedItems.Item(0).Tag Then
+                If TotalDownloads(cont).ItemID = ListView1.SelectedItems.Item(0).Tag Then
                     ' Only the first selected item is used, and the loop stops at its first
                     ' matching entry.
-                    PendingClipboardURLs_Form.TextBox1.Text = TotalDownloads(cont).GetPendingURLs()
-                    PendingClipboardURLs_Form.Show()
+                    ManualURL.Show()
+                    ManualURL.TextBox1.Text = TotalDownloads(cont).GetPendingURLs()
                     Exit For
                 End If
             End If
@@ -280,23 +280,23 @@ Partial Public Class main
     End Sub
 
     Private Sub SpyClipboard(ByVal sender As Object, ByVal e As EventArgs)
-        If SpyClipContext.Tag = eStop Then
+        If btn_resume.Tag = eStop Then
             ' New String(0) {} holds one Nothing element, so Length is 1, not 0.
-            clipServerString = New String(0) {} 'Reset clipserver if process is stopping it
+            ManualDownload = New String(0) {} 'Reset clipserver if process is stopping it
         Else
             passClipboardDLs = False 'reset flag
 
             'Opens the Client
-            ClipCalValues.ShowDialog()
+            ManualURL.ShowDialog()
             ' A Nothing or empty list leaves the monitor unstarted.
-            If clipServerString Is Nothing Then
+            If ManualDownload Is Nothing Then
                 Exit Sub
             End If
-            If clipServerString.Length > 0 Then
-                If Not saveSettings Then
-                    ' Repeated URLs are only removed when saveSettings is False. The counter is
+            If ManualDownload.Length > 0 Then
+                If Not IS_REGISTERED Then
+                    ' Repeated URLs are only removed when IS_REGISTERED is False. The counter is
                     ' reset to 0 after the message so the next batch reports only its own count.
-                    clipServerString = DirectCast(removeRepeatedURLs(clipServerString), String())
+                    ManualDownload = DirectCast(removeRepeatedURLs(ManualDownload), String())
                     'Shows a message indicating how many URL's where removed
                     If removedURLlistSetup > 0 Then
                         MsgBox(removedURLlistSetup.ToString() & lblRepeatedURLsRm & lblOperationReady, MsgBoxStyle.Exclamation, eRemovedURLs)
@@ -304,8 +304,8 @@ Partial Public Class main
                     End If
                 End If
 
-                ' Each start makes a new thread, so checkClipboardURLs runs off the UI thread.
-                clipboardSupportedFormatsThread = New Thread(AddressOf checkClipboardURLs)
+                ' Each start makes a new thread, so rd runs off the UI thread.
+                clipboardSupportedFormatsThread = New Thread(AddressOf rd)
                 clipboardSupportedFormatsThread.Name = "clipboardSupportedFormatsThread"
                 clipboardSupportedFormatsThread.Start()
             End If
@@ -314,19 +314,19 @@ Partial Public Class main
 
     Private Sub AddLinkToQueueHandler(ByVal sender As Object, ByVal e As EventArgs)
         passClipboardDLs = True 'Reset flag
-        Dim addLinkURL As String = TextBoxLink.Text
+        Dim addLinkURL As String = urltextbox.Text
         If addLinkURL = String.Empty Then
             MsgBox(errorNoLink, MsgBoxStyle.Information, Application.ProductName)
             Exit Sub
         End If
 
-        ' Duplicate links are only rejected when saveSettings is False.
-        If Not saveSettings AndAlso isURLinDownloadList(addLinkURL) Then
-            DuplicatedLink_f.Show()
+        ' Duplicate links are only rejected when IS_REGISTERED is False.
+        If Not IS_REGISTERED AndAlso isURLinDownloadList(addLinkURL) Then
+            Purchase.Show()
             Exit Sub
         End If
 
-        If IsNonDownloadableURL(addLinkURL) Then
+        If CheckURLDownloadable(addLinkURL) Then
             MsgBox(errCannotHandleURL, MsgBoxStyle.Information, lblError)
             Exit Sub
         End If
@@ -415,7 +415,7 @@ Partial Public Class main
         Else
             myDownloader.getVideoLinkAsync(addLinkURL)
         End If
-        AddLinkToQueue.Enabled = True
+        btn_download.Enabled = True
     End Sub
 
     ''' <summary>
@@ -441,28 +441,28 @@ Partial Public Class main
     End Function
 
     Private Sub clearcurrentLink(ByVal sender As Object, ByVal e As EventArgs)
-        AddLinkToQueue.Enabled = False
-        TextBoxLink.Text = String.Empty
+        btn_download.Enabled = False
+        urltextbox.Text = String.Empty
     End Sub
 
     Private Sub removeAddQueue(ByVal sent As Object, ByVal Krk As System.Windows.Forms.KeyEventArgs)
-        AddLinkToQueue.Enabled = False
+        btn_download.Enabled = False
     End Sub
 
     Private Sub resetWebForm(ByVal sender As Object, ByVal e As ColumnWidthChangedEventArgs)
-        adaptReport()
+        CreateNewProgressThread()
     End Sub
 
     Private Sub resetWebForm(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        adaptReport()
+        CreateNewProgressThread()
     End Sub
 
     Public Sub adaptColumns()
         On Error Resume Next
         ' Column 0 takes the width left by columns 1 to 3 minus 30 pixels, e.g. 800 - 100 - 120 -
-        ' 80 - 30 = 470. On Error Resume Next lets adaptReport still run if this line fails.
-        DownloadListview.Columns(0).Width = DownloadListview.Width - DownloadListview.Columns(1).Width - DownloadListview.Columns(2).Width - DownloadListview.Columns(3).Width - 30
-        adaptReport()
+        ' 80 - 30 = 470. On Error Resume Next lets CreateNewProgressThread still run if this line fails.
+        ListView1.Columns(0).Width = ListView1.Width - ListView1.Columns(1).Width - ListView1.Columns(2).Width - ListView1.Columns(3).Width - 30
+        CreateNewProgressThread()
     End Sub
 
     Private Sub resetOnBrowserChange(ByVal sender As Object, ByVal e As EventArgs)
@@ -470,39 +470,39 @@ Partial Public Class main
     End Sub
 
     Private Sub ResetKrkWebfrm(ByVal FrmRst As Object, ByVal FrnRt As EventArgs)
-        adaptReport()
+        CreateNewProgressThread()
     End Sub
 
     Private Sub ReloadKrkWebFrm(ByVal FRRst As Object, ByVal FnrsK As EventArgs)
-        adaptReport()
+        CreateNewProgressThread()
     End Sub
 
     Private Sub LinkFormatChanged(ByVal sender As Object, ByVal e As EventArgs)
 
-        ' Without saveSettings, 1080p is refused and the box falls back to automatic.
-        If Not saveSettings And LinkFormatCB.Text.ToUpper = e1080P Then
-            LinkFormatCB.Text = eAutomatic
-            DuplicatedLink_f.Show()
+        ' Without IS_REGISTERED, 1080p is refused and the box falls back to automatic.
+        If Not IS_REGISTERED And res.Text.ToUpper = e1080P Then
+            res.Text = eAutomatic
+            Purchase.Show()
             Exit Sub
         End If
 
         ' Auto stores the label text as DownloadQuality and skips retrieveFormat. Every other
         ' choice loads its values, and retrieveFormat saves the format itself.
-        If LinkFormatCB.Text = lblAuto Then
-            DownloadQuality = LinkFormatCB.Text
-            AddLinkToQueue.Enabled = False
+        If res.Text = lblAuto Then
+            DownloadQuality = res.Text
+            btn_download.Enabled = False
         Else
-            AddLinkToQueue.Enabled = True
+            btn_download.Enabled = True
             retrieveFormat()
         End If
 
-        If LinkFormatCB.Text = lblMulti Then
+        If res.Text = lblMulti Then
             ManualMultiDLinks = True
         Else
             ManualMultiDLinks = False
         End If
 
-        putStringBetween(programSettings, cmbFormat, DownloadQuality)
+        readConfig.writeValue(programSettings, cmbFormat, DownloadQuality)
 
     End Sub
 
@@ -512,14 +512,14 @@ Partial Public Class main
 
     Private Sub changeSaveLocation(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            changeVideosFolder.ShowDialog()
+            FolderBrowserDialog1.ShowDialog()
             ' validateFolderPath runs before the path is saved and shown. Errors from the dialog
             ' or from saving are ignored.
-            If changeVideosFolder.SelectedPath <> String.Empty Then
-                savelocation = changeVideosFolder.SelectedPath
+            If FolderBrowserDialog1.SelectedPath <> String.Empty Then
+                savelocation = FolderBrowserDialog1.SelectedPath
                 validateFolderPath(savelocation)
-                putStringBetween(defaultFoldersSET, varChngVdsFolder, savelocation)
-                AVDLocation.Text = savelocation
+                readConfig.writeValue(defaultFoldersSET, varChngVdsFolder, savelocation)
+                savetext.Text = savelocation
             End If
         Catch ex As Exception
         End Try
@@ -537,7 +537,7 @@ Partial Public Class main
         MsgBox(ffmpegDownloaderSVR, MsgBoxStyle.OkOnly, Nothing)
     End Sub
 
-    Private Sub dosomething(ByVal opc As Integer, ByVal searchFirst As String, ByVal fname As String, ByVal varaddLinkURL As String)
+    Private Sub dosomething(ByVal opc As Integer, ByVal searchFirst As String, ByVal fname As String, ByVal varaddLinkURL As String) Handles myDownloader.linkReady
         While addingManualUrl
             System.Threading.Thread.Sleep(50)
         End While
@@ -575,7 +575,7 @@ Partial Public Class main
             contlist = urlFinders.Length
             ReDim Preserve urlFinders(contlist)
             urlFinders(contlist) = searchFirst
-            txtClipboardMonitorOptions.Text = contlist.ToString + vbNewLine + gReadyLinks
+            tsl_status.Text = contlist.ToString + vbNewLine + gReadyLinks
             ' The per-link message only appears after a manual add. SpyClipboard clears this flag
             ' so a clipboard batch runs without prompts.
             If passClipboardDLs Then
@@ -636,20 +636,20 @@ Partial Public Class main
             End If
         Next contaloop
 
-        adaptStatus(id, 0, mp4kb(CLng(maxwidth)) + " / " + mp4kb(CLng(ihd)) + " (" + formatPercent(CLng(download)) + " %)", timerBuilder(CLng(ihd), CLng(maxwidth)), sizefinder(CLng(ihd), CLng(maxwidth)), inProgressColor, formatSpeed(ksbtye))
+        adaptStatus(id, 0, qu(CLng(maxwidth)) + " / " + qu(CLng(ihd)) + " (" + formatPercent(CLng(download)) + " %)", qt(CLng(ihd), CLng(maxwidth)), yt(CLng(ihd), CLng(maxwidth)), inProgressColor, formatSpeed(ksbtye))
     End Sub
 
     Private Sub deleteFromDownloadList(ByVal sender As Object, ByVal e As EventArgs)
         'Checks if something is selected
-        If DownloadListview.SelectedItems Is Nothing Then Exit Sub
-        If DownloadListview.SelectedItems.Count = 0 Then Exit Sub
+        If ListView1.SelectedItems Is Nothing Then Exit Sub
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
 
         ' Entries are cancelled and removed but not flagged mustDelete, unlike noSpySpy. There is
         ' no Exit For, so every entry with the selected ItemID is affected.
-        For cont As Integer = 0 To DownloadListview.SelectedItems.Count - 1
+        For cont As Integer = 0 To ListView1.SelectedItems.Count - 1
             For cont2 As Integer = 0 To TotalDownloads.Length - 1
                 If Not (TotalDownloads(cont2) Is Nothing) Then
-                    If TotalDownloads(cont2).ItemID = DownloadListview.SelectedItems.Item(cont).Tag Then
+                    If TotalDownloads(cont2).ItemID = ListView1.SelectedItems.Item(cont).Tag Then
                         TotalDownloads(cont2).cancelDownload()
                         TotalDownloads(cont2).removeMe()
                     End If
@@ -659,16 +659,16 @@ Partial Public Class main
     End Sub
 
     Private Sub DismissFailedDownloads(ByVal sender As Object, ByVal e As EventArgs)
-        If DownloadListview.SelectedItems Is Nothing Then Exit Sub
-        If DownloadListview.SelectedItems.Count = 0 Then Exit Sub
+        If ListView1.SelectedItems Is Nothing Then Exit Sub
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
 
         ' A selection is required, yet every listed download with status 6 or 11 is flagged, not
         ' only the selected ones.
         For cont As Integer = 0 To TotalDownloads.Length - 1
             If Not (TotalDownloads(cont) Is Nothing) Then
                 If TotalDownloads(cont).StatusVariable = 6 Or TotalDownloads(cont).StatusVariable = 11 Then
-                    For cont2 As Integer = 0 To DownloadListview.Items.Count - 1
-                        If TotalDownloads(cont).ItemID = DownloadListview.Items.Item(cont2).Tag Then
+                    For cont2 As Integer = 0 To ListView1.Items.Count - 1
+                        If TotalDownloads(cont).ItemID = ListView1.Items.Item(cont2).Tag Then
                             TotalDownloads(cont).mustDelete = True
                             Exit For
                         End If
@@ -680,15 +680,15 @@ Partial Public Class main
 
     Private Sub noSpySpy()
         'Checks if something is selected
-        If DownloadListview.SelectedItems Is Nothing Then Exit Sub
-        If DownloadListview.SelectedItems.Count = 0 Then Exit Sub
+        If ListView1.SelectedItems Is Nothing Then Exit Sub
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
 
         ' Each matching entry is stopped, removed and flagged mustDelete. The Delete key and the
         ' delete menu item both come here.
-        For cont As Integer = 0 To DownloadListview.SelectedItems.Count - 1
+        For cont As Integer = 0 To ListView1.SelectedItems.Count - 1
             For cont2 As Integer = 0 To TotalDownloads.Length - 1
                 If Not (TotalDownloads(cont2) Is Nothing) Then
-                    If TotalDownloads(cont2).ItemID = DownloadListview.SelectedItems.Item(cont).Tag Then
+                    If TotalDownloads(cont2).ItemID = ListView1.SelectedItems.Item(cont).Tag Then
                         TotalDownloads(cont2).stopDownload()
                         TotalDownloads(cont2).removeMe()
                         TotalDownloads(cont2).mustDelete = True
@@ -710,14 +710,14 @@ Partial Public Class main
     End Sub
 
     Private Sub httpOpener(ByVal sender As Object, ByVal e As MouseEventArgs)
-        If DownloadListview.SelectedItems Is Nothing Then Exit Sub
-        If DownloadListview.SelectedItems.Count = 0 Then
+        If ListView1.SelectedItems Is Nothing Then Exit Sub
+        If ListView1.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
         For cont As Integer = 0 To TotalDownloads.Length - 1
             If Not (TotalDownloads(cont) Is Nothing) Then
-                If TotalDownloads(cont).ItemID = DownloadListview.SelectedItems.Item(0).Tag Then
+                If TotalDownloads(cont).ItemID = ListView1.SelectedItems.Item(0).Tag Then
                     ' The file is only opened when downloadStatus is 2. Errors from Process.Start
                     ' are ignored.
                     If TotalDownloads(cont).downloadStatus = 2 Then
@@ -737,11 +737,11 @@ Partial Public Class main
     ''' </summary>
     ''' <param name="sender">Sender of the event.</param>
     ''' <param name="e">Event arguments</param>
-    Private Sub selectedDownloadChangedEvent(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
+    Private Sub selectedDownloadChangedEvent(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
 
         ' The Handles clause ties this to FormClosing. More than one selected item hides the three
         ' menu entries.
-        If DownloadListview.SelectedItems.Count > 1 Then
+        If ListView1.SelectedItems.Count > 1 Then
             DismissAllToolStripMenuItem.Visible = False
             ClearItemsListBox.Visible = False
             CopyItemURLToClipboard.Visible = False

@@ -14,7 +14,7 @@ Partial Public Class main
 
     Private Delegate Sub SUBDL(ByVal p0 As String, ByVal p1 As String)
 
-    Private Delegate Sub SUBDL1(ByVal p0 As String, ByVal p1 As String, ByVal p2 As String, ByRef p3 As d)
+    Private Delegate Sub SUBDL1(ByVal p0 As String, ByVal p1 As String, ByVal p2 As String, ByRef p3 As videoCls)
 
     Private Delegate Sub ALLDELEGATE(ByVal p0 As Boolean)
 
@@ -239,8 +239,8 @@ Partial Public Class main
 
         ' Both query values come from stored settings and default to empty, so the request is
         ' still sent when they were never saved.
-        myVersion = ReadSetting(kq(84119823), kq(84119870), String.Empty)
-        Dim myKey As String = ReadSetting(kq(84119823), kq(84119850), String.Empty)
+        myVersion = readConfig.readValue(kq(84119823), kq(84119870), String.Empty)
+        Dim myKey As String = readConfig.readValue(kq(84119823), kq(84119850), String.Empty)
         Dim objReader As StreamReader
         Dim toopen As String = kq(84131420) & myVersion & kq(84131390) & myKey
         Dim outstr As String
@@ -255,8 +255,8 @@ Partial Public Class main
             ' Restricted mode retitles the window and hides both manual-entry menu items. Nothing
             ' in this method shows them again.
             Me.Text = kq(84131370)
-            AddFromClipBoard_ToolStripItem.Visible = False
-            AD_ManualUrl_ToolStripItem.Visible = False
+            btn_resume.Visible = False
+            btn_newdownload.Visible = False
 
         End If
 
@@ -299,55 +299,55 @@ Partial Public Class main
     End Sub
 
     Private Sub AddFromClipBoard_ToolStripItem_Click(ByVal sender As Object, ByVal e As EventArgs)
-        ClipBoard.Show()
+        ManualURL.Show()
     End Sub
 
     Private Sub MoveUp_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
-        MoveUp_ToolStripItem.ForeColor = Color.Black
+        btn_info.ForeColor = Color.Black
     End Sub
 
     Private Sub MoveUp_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
-        MoveUp_ToolStripItem.ForeColor = Color.White
+        btn_info.ForeColor = Color.White
     End Sub
 
     Private Sub MoveDown_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
-        MoveDown_ToolStripItem.ForeColor = Color.Black
+        btn_settings.ForeColor = Color.Black
     End Sub
 
     Private Sub MoveDown_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
-        MoveDown_ToolStripItem.ForeColor = Color.White
+        btn_settings.ForeColor = Color.White
     End Sub
 
     Private Sub RemoveSelected_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
-        RemoveSelected_ToolStripItem.ForeColor = Color.Black
+        btn_remove.ForeColor = Color.Black
     End Sub
 
     Private Sub RemoveSelected_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
-        RemoveSelected_ToolStripItem.ForeColor = Color.White
+        btn_remove.ForeColor = Color.White
     End Sub
 
     Private Sub ClearListBox_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
-        ClearListBox_ToolStripItem.ForeColor = Color.Black
+        btn_pause.ForeColor = Color.Black
     End Sub
 
     Private Sub ClearListBox_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
-        ClearListBox_ToolStripItem.ForeColor = Color.White
+        btn_pause.ForeColor = Color.White
     End Sub
 
     Private Sub AD_ManualUrl_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
-        AD_ManualUrl_ToolStripItem.ForeColor = Color.Black
+        btn_newdownload.ForeColor = Color.Black
     End Sub
 
     Private Sub AD_ManualUrl_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
-        AD_ManualUrl_ToolStripItem.ForeColor = Color.White
+        btn_newdownload.ForeColor = Color.White
     End Sub
 
     Private Sub AddFromClipBoard_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
-        AddFromClipBoard_ToolStripItem.ForeColor = Color.Black
+        btn_resume.ForeColor = Color.Black
     End Sub
 
     Private Sub AddFromClipBoard_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
-        AddFromClipBoard_ToolStripItem.ForeColor = Color.White
+        btn_resume.ForeColor = Color.White
     End Sub
 
 End Class

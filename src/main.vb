@@ -66,20 +66,69 @@ Partial Public Class main
     Friend WithEvents RemoveErrorsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip
+    Friend WithEvents VideoDownloader_MenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClipboardMonitor_MenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClipperControl_MenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents arr5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents qd As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsl_status As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents arr1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents arr4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents arr6 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents savedirstatuslabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents linkstatuslabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents add As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents remove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents removeall As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents arr7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents arr8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents arr9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents arr10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents pro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DismissAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearItemsListBox As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyItemURLToClipboard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents btn_newdownload As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_pause As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_resume As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btn_remove As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btn_info As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_settings As System.Windows.Forms.ToolStripButton
+    Friend WithEvents brokentimer As System.Windows.Forms.Timer
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents urltextbox As System.Windows.Forms.TextBox
+    Friend WithEvents videopanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents vp As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents urllabel As System.Windows.Forms.Label
+    Friend WithEvents res As System.Windows.Forms.ComboBox
+    Friend WithEvents btn_download As System.Windows.Forms.Button
+    Friend WithEvents tlsp_savetype As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents savetext As System.Windows.Forms.TextBox
+    Friend WithEvents saveto As System.Windows.Forms.Button
+    Friend WithEvents label_resolution As System.Windows.Forms.Button
 
     Dim remainingMessages As Boolean
     ''' <summary>
     ''' Declaring it WithEvents lets handlers with a Handles clause receive the library's events,
     ''' and they are reattached whenever the field is reassigned.
     ''' </summary>
-    Dim WithEvents myDownloader As videoDownloaderLib.link ' Instance of videoDownloaderLib (a COM library)
+    Friend WithEvents myDownloader As videoDownloaderLib.link ' Instance of videoDownloaderLib (a COM library)
     Private CancelAll As Boolean
     ''' <summary>
     ''' The array is declared without a size, so it is Nothing until it is first sized.
     ''' </summary>
-    Private myIndex() As DownloadObj
+    Private myIndex() As videoCls
     Private listenThread As System.Threading.Thread
     Private working As Boolean
     Private checkingThread As System.Threading.Thread
