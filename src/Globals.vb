@@ -194,10 +194,11 @@ Public Module ImageNEX
 End Module
 
 ''' <summary>
-''' Stand-in for the program's hidden texts: hands back the key as text, decodes nothing.
+''' Stand-in for the program's hidden texts: hands back the key as text, decodes nothing. The
+''' "|*" after it keeps the text usable where a file dialog filter is expected.
 ''' </summary>
 Public Module r
     Public Function kq(ByVal key As Integer) As String
-        Return key.ToString()
+        Return key.ToString() & "|*"
     End Function
 End Module

@@ -361,9 +361,9 @@ Partial Public Class main
 
                         Dim img As Image
                         If File.Exists(Application.StartupPath & "\theme\" & IMAGE) Then
-                            img = New Bitmap(Application.StartupPath & "\theme\" & IMAGE, True)
+                            img = New Bitmap(File.OpenRead(Application.StartupPath & "\theme\" & IMAGE), True)
                         Else
-                            img = New Bitmap(Application.StartupPath & DEFAULT_IMAGE_WRITING, True)
+                            img = New Bitmap(File.OpenRead(Application.StartupPath & DEFAULT_IMAGE_WRITING), True)
                         End If
                         ' The last four characters are cut off, so "blue.thm" appears as "blue".
                         ' choiceTheme adds DOT & THM back to reopen the file.
@@ -475,9 +475,9 @@ Partial Public Class main
             ToolStripDropDownButton1.Text = lastTmp.Substring(0, lastTmp.Length - 4)
 
             If File.Exists(Application.StartupPath & "\theme\" & IMAGE) Then
-                ToolStripDropDownButton1.Image = New Bitmap(Application.StartupPath & "\theme\" & IMAGE, True)
+                ToolStripDropDownButton1.Image = New Bitmap(File.OpenRead(Application.StartupPath & "\theme\" & IMAGE), True)
             Else
-                ToolStripDropDownButton1.Image = New Bitmap(Application.StartupPath & DEFAULT_IMAGE_WRITING, True)
+                ToolStripDropDownButton1.Image = New Bitmap(File.OpenRead(Application.StartupPath & DEFAULT_IMAGE_WRITING), True)
             End If
 
             'Loading Theme Finished
