@@ -1,0 +1,13 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub MainWindowLoadsAndCloses()
+        Dim form As main = OpenMain()
+        Assert.Equal(19, form.res.Items.Count)
+        Assert.Equal("default", form.ToolStripDropDownButton1.Text)
+        Assert.Equal(SaveFolder, form.savetext.Text)
+        CloseMain(form)
+        Assert.True(form.IsDisposed)
+    End Sub
+
+End Class
