@@ -569,6 +569,7 @@ Partial Public Class main
             TotalDownloads(contlist) = dwnlder
             TotalDownloads(contlist).isCanceled = False
             queueDownload(searchFirst, vidName, varaddLinkURL, TotalDownloads(contlist))
+            addingManualUrl = False
         Else
             ' The link goes into a new last slot. With 2 slots, contlist = 2, the array grows to 3
             ' and the number shown is 2.
