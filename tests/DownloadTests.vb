@@ -1,0 +1,80 @@
+Public Class DownloadTests
+
+    Private Shared Function Entries(ByVal form As main) As videoCls()
+        Return DirectCast(Member(form, "TotalDownloads"), videoCls())
+    End Function
+
+    Private Shared Function Download(ByVal form As main, ByVal url As String) As videoCls
+        form.urltextbox.Text = url
+        form.btn_download.PerformClick()
+        Assert.True(WaitUntil(Function() Entries(form).Any(Function(v) v IsNot Nothing AndAlso v.ay = url), 20))
+        Return Entries(form).First(Function(v) v IsNot Nothing AndAlso v.ay = url)
+    End Function
+
+    <Fact>
+    Public Sub PageUrlIsDownloadedIntoTheSaveFolder()
+        Dim clip(204799) As Byte
+        Call New Random(1).NextBytes(clip)
+        Serve("www.example.test", "watch.html", "<html><title>Clip one</title><a href=""clip1.flv"">x</a></html>")
+        Serve("www.example.test", "clip1.flv", clip)
+        Dim form As main = OpenMain()
+        Dim entry As videoCls = Download(form, "http://www.example.test/watch.html")
+        Assert.True(WaitUntil(Function() entry.StatusVariable = 10, 30))
+        Assert.Equal("Clip one", form.ListView1.Items(0).Text)
+        Assert.Equal(gn, form.ListView1.Items(0).SubItems(1).Text)
+        Assert.Equal(clip, File.ReadAllBytes(entry.savePath))
+        Assert.StartsWith(SaveFolder & "Clip one", entry.savePath)
+        CloseMain(form)
+    End Sub
+
+    <Fact>
+    Public Sub SmallFileIsDeletedAsCorruptAndMissingVideoFails()
+        Serve("small.example.test", "watch.html", "<title>Small</title><a href=""small.flv"">x</a>")
+        Serve("small.example.test", "small.flv", New Byte(499) {})
+        Serve("gone.example.test", "watch.html", "<title>Gone</title><a href=""gone.flv"">x</a>")
+        Dim form As main = OpenMain()
+        Dim small As videoCls = Download(form, "http://small.example.test/watch.html")
+        Dim gone As videoCls = Download(form, "http://gone.example.test/watch.html")
+        Assert.True(WaitUntil(Function() small.StatusVariable = 11 AndAlso gone.bd, 30))
+        Assert.False(File.Exists(small.savePath))
+        Assert.False(File.Exists(small.downloadClient.co))
+        Assert.Equal(6, gone.StatusVariable)
+        Dim goneRow As ListViewItem = form.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Tag = gone.ItemID)
+        Assert.Equal(4, goneRow.ImageIndex)
+        CloseMain(form)
+    End Sub
+
+    <Fact>
+    Public Sub NoMoreThanTheSimultaneousLimitTransfer()
+        Serve("limit.example.test", "a.html", "<title>A</title><a href=""a.flv"">x</a>")
+        Serve("limit.example.test", "a.flv", New Byte(2047) {})
+        Dim form As main = OpenMain()
+        simultaneousDownload = 1
+        Dim busy As New videoCls With {.StatusVariable = 2, .downloadStatus = 1}
+        Dim list As videoCls() = Entries(form)
+        list(list.Length - 1) = busy
+        ReDim Preserve list(list.Length)
+        form.GetType().GetField("TotalDownloads", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(form, list)
+        Dim waiting As videoCls = Download(form, "http://limit.example.test/a.html")
+        Assert.True(WaitUntil(Function() waiting.StatusVariable = 2, 20))
+        WaitUntil(Function() False, 2)
+        Assert.Equal(0, waiting.downloadStatus)
+        busy.downloadStatus = 0
+        Assert.True(WaitUntil(Function() waiting.StatusVariable = 10, 20))
+        CloseMain(form)
+    End Sub
+
+    <Fact>
+    Public Sub SameLinkAgainOpensRegistrationForUnregisteredUser()
+        Serve("twice.example.test", "watch.html", "<title>Twice</title><a href=""t.flv"">x</a>")
+        Serve("twice.example.test", "t.flv", New Byte(2047) {})
+        Dim form As main = OpenMain()
+        Download(form, "http://twice.example.test/watch.html")
+        form.btn_download.PerformClick()
+        Assert.True(Global.AllVideoDownloader.My.MyProject.Forms.Purchase.Visible)
+        Assert.Equal(1, form.ListView1.Items.Count)
+        Global.AllVideoDownloader.My.MyProject.Forms.Purchase.Close()
+        CloseMain(form)
+    End Sub
+
+End Class
