@@ -933,9 +933,9 @@ Partial Public Class main
         Dim newVideo As videoCls
 
 
-        ' Videos use the same one-ahead layout. With TotalDownloads holding only the empty slot 0,
-        ' nPosition is 1, the array grows to upper bound 1, and the video is stored at index 1.
-        nPosition = TotalDownloads.Length
+        ' Videos use the same one-ahead layout: the video takes the empty last slot and the
+        ' array grows by one, so an empty slot stays at the end for the next add.
+        nPosition = TotalDownloads.Length - 1
         getCurrentDownloads()
         ReDim Preserve TotalDownloads(TotalDownloads.Length)
 
@@ -949,6 +949,7 @@ Partial Public Class main
         newVideo.addVideo(file, title, messaggio, originalURL)
 
         TotalDownloads(nPosition) = newVideo
+        queueDownload(originalURL, title, file, TotalDownloads(nPosition))
 
     End Sub
 

@@ -7,8 +7,12 @@ Public Class DownloadTests
     Private Shared Function Download(ByVal form As main, ByVal url As String) As videoCls
         form.urltextbox.Text = url
         form.btn_download.PerformClick()
-        Assert.True(WaitUntil(Function() Entries(form).Any(Function(v) v IsNot Nothing AndAlso v.ay = url), 20))
-        Return Entries(form).First(Function(v) v IsNot Nothing AndAlso v.ay = url)
+        Dim entry As videoCls = Nothing
+        Assert.True(WaitUntil(Function()
+                                  entry = Entries(form).FirstOrDefault(Function(v) v IsNot Nothing AndAlso v.ay = url)
+                                  Return entry IsNot Nothing AndAlso form.ListView1.Items.Cast(Of ListViewItem).Any(Function(i) i.Tag = entry.ItemID)
+                              End Function, 20))
+        Return entry
     End Function
 
     <Fact>

@@ -71,6 +71,25 @@ Public Module TestHost
         Return True
     End Function
 
+    ''' <summary>Runs action, closing each message box it opens; returns their captions.</summary>
+    Public Function Dismissing(ByVal action As Action) As List(Of String)
+        Dim captions As New List(Of String)
+        Dim closer As New Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                                        captions.Add(box.Text)
+                                        box.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Try
+            action()
+        Finally
+            closer.Stop()
+        End Try
+        Return captions
+    End Function
+
     ''' <summary>A private member of the window (field or method), as its own code uses it.</summary>
     Public Function Member(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
