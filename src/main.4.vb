@@ -622,6 +622,7 @@ ExitHandler:
         Dim myfilesize As Long
         Try
             changeStateMultiple(False)
+            ManualDownload = RemoveRejectedUrls(ManualDownload)
             For n = 0 To ManualDownload.Length - 1
 
                 ' Without IS_REGISTERED, the 21st link (index 20) stops the loop with a message. Links before

@@ -283,6 +283,7 @@ Partial Public Class main
         If btn_resume.Tag = eStop Then
             ' New String(0) {} holds one Nothing element, so Length is 1, not 0.
             ManualDownload = New String(0) {} 'Reset clipserver if process is stopping it
+            btn_resume.Tag = Nothing
         Else
             passClipboardDLs = False 'reset flag
 
@@ -308,6 +309,8 @@ Partial Public Class main
                 clipboardSupportedFormatsThread = New Thread(AddressOf rd)
                 clipboardSupportedFormatsThread.Name = "clipboardSupportedFormatsThread"
                 clipboardSupportedFormatsThread.Start()
+                ' While the batch runs, the same button stops it.
+                btn_resume.Tag = eStop
             End If
         End If
     End Sub

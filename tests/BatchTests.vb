@@ -1,0 +1,54 @@
+Public Class BatchTests
+
+    <Fact>
+    Public Sub LinkListDownloadQueuesEveryLink()
+        Serve("list.example.test", "one.html", "<title>List one</title><a href=""one.flv"">x</a>")
+        Serve("list.example.test", "two.html", "<title>List two</title><a href=""two.flv"">x</a>")
+        Serve("list.example.test", "one.flv", New Byte(1500) {})
+        Serve("list.example.test", "two.flv", New Byte(2500) {})
+        Dim form As main = OpenMain()
+        Dim list As ManualURL = Global.AllVideoDownloader.My.MyProject.Forms.ManualURL
+        list.Show()
+        list.TextBox1.Text = "http://list.example.test/one.html" & kq(84121470) & "http://list.example.test/two.html" & kq(84121470)
+        list.Button2.PerformClick()
+        Assert.True(WaitUntil(Function() File.Exists(SaveFolder & "List one" & cextension) AndAlso File.Exists(SaveFolder & "List two" & cextension), 30))
+        Assert.Equal(2, form.ListView1.Items.Count)
+        Assert.Equal(2501, New FileInfo(SaveFolder & "List two" & cextension).Length)
+        CloseMain(form)
+    End Sub
+
+    <Fact>
+    Public Sub UnregisteredBatchStopsAtThe21stLink()
+        Dim form As main = OpenMain()
+        ManualDownload = Enumerable.Range(1, 25).Select(Function(n) "http://none.example.test/p" & n & ".html").ToArray()
+        Dim shown As List(Of String) = Dismissing(Sub() form.rd())
+        Assert.Equal(1, shown.Count)
+        Assert.True(WaitUntil(Function() DirectCast(Member(form, "urlFinders"), String()).Length = 21, 20))
+        WaitUntil(Function() False, 1)
+        Assert.Equal(21, DirectCast(Member(form, "urlFinders"), String()).Length)
+        CloseMain(form)
+    End Sub
+
+    <Fact>
+    Public Sub RepeatedLinksAreRemovedAndCounted()
+        Dim form As main = OpenMain()
+        Dim kept = DirectCast(Member(form, "removeRepeatedURLs", New Object() {New String() {"a", "b", "a", "a"}}), String())
+        Assert.Equal({"a", "b"}, kept)
+        Assert.Equal(2, Member(form, "removedURLlistSetup"))
+        CloseMain(form)
+    End Sub
+
+    <Fact>
+    Public Sub CopiedLinkGoesIntoTheUrlBoxButPlainWordsDoNot()
+        Dim form As main = OpenMain()
+        Clipboard.SetText("http://copied.example.test/v")
+        Assert.True(WaitUntil(Function() form.urltextbox.Text = "http://copied.example.test/v", 10))
+        Clipboard.SetText("www.copied.example.test/w")
+        Assert.True(WaitUntil(Function() form.urltextbox.Text = "www.copied.example.test/w", 10))
+        Clipboard.SetText("plain words")
+        WaitUntil(Function() False, 2)
+        Assert.Equal("www.copied.example.test/w", form.urltextbox.Text)
+        CloseMain(form)
+    End Sub
+
+End Class
