@@ -21,7 +21,7 @@ Public Class BatchTests
     Public Sub UnregisteredBatchStopsAtThe21stLink()
         Dim form As main = OpenMain()
         ManualDownload = Enumerable.Range(1, 25).Select(Function(n) "http://none.example.test/p" & n & ".html").ToArray()
-        Dim shown As List(Of String) = Dismissing(Sub() form.rd())
+        Dim shown As List(Of Form) = Dismissing(Sub() form.rd())
         Assert.Equal(1, shown.Count)
         Assert.True(WaitUntil(Function() DirectCast(Member(form, "urlFinders"), String()).Length = 21, 20))
         WaitUntil(Function() False, 1)

@@ -1,10 +1,10 @@
 Public Class DownloadTests
 
-    Private Shared Function Entries(ByVal form As main) As videoCls()
+    Friend Shared Function Entries(ByVal form As main) As videoCls()
         Return DirectCast(Member(form, "TotalDownloads"), videoCls())
     End Function
 
-    Private Shared Function Download(ByVal form As main, ByVal url As String) As videoCls
+    Friend Shared Function Download(ByVal form As main, ByVal url As String) As videoCls
         form.urltextbox.Text = url
         form.btn_download.PerformClick()
         Dim entry As videoCls = Nothing

@@ -46,7 +46,7 @@ End Class
         WriteScript("broken.example.test", "Public Class Broken" & vbLf & "    Sub x(" & vbLf & "End Class")
         Dim form As main = OpenMain()
         form.urltextbox.Text = "http://broken.example.test/page.html"
-        Dim shown As List(Of String) = Dismissing(Sub() form.btn_download.PerformClick())
+        Dim shown As List(Of Form) = Dismissing(Sub() form.btn_download.PerformClick())
         Assert.Equal(1, shown.Count)
         Assert.Equal(0, form.ListView1.Items.Count)
         Dim results = CompileCode("Public Class Broken" & vbLf & "    Sub x(" & vbLf & "End Class", Path.Combine(Root, "dll"), Languages.VB)

@@ -71,13 +71,13 @@ Public Module TestHost
         Return True
     End Function
 
-    ''' <summary>Runs action, closing each message box it opens; returns their captions.</summary>
-    Public Function Dismissing(ByVal action As Action) As List(Of String)
-        Dim captions As New List(Of String)
+    ''' <summary>Runs action, closing each dialog of the type it opens (message boxes unless told); returns them.</summary>
+    Public Function Dismissing(ByVal action As Action, Optional ByVal dialogType As String = "MessageBoxForm") As List(Of Form)
+        Dim shown As New List(Of Form)
         Dim closer As New Timer With {.Interval = 200}
         AddHandler closer.Tick, Sub()
-                                    For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
-                                        captions.Add(box.Text)
+                                    For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = dialogType AndAlso f.Visible).ToList()
+                                        shown.Add(box)
                                         box.Close()
                                     Next
                                 End Sub
@@ -87,7 +87,7 @@ Public Module TestHost
         Finally
             closer.Stop()
         End Try
-        Return captions
+        Return shown
     End Function
 
     ''' <summary>A private member of the window (field or method), as its own code uses it.</summary>
