@@ -45,9 +45,9 @@ Public Module TestHost
     End Sub
 
     ''' <summary>Opens the main window as the program does and waits for its Load.</summary>
-    Public Function OpenMain() As main
+    Public Function OpenMain(Optional ByVal keepSettings As Boolean = False) As main
         Init()
-        readConfig.writeValue(defaultFoldersSET, varChngVdsFolder, SaveFolder)
+        If Not keepSettings Then readConfig.writeValue(defaultFoldersSET, varChngVdsFolder, SaveFolder)
         Dim form As main = Global.AllVideoDownloader.My.MyProject.Forms.main
         form.Show()
         WaitUntil(Function() form.res.Items.Count > 0, 20)
