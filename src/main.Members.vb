@@ -142,6 +142,11 @@ Partial Public Class main
         Return Math.Round(bytesPerSecond / 1024, 1).ToString & " KB/s"
     End Function
 
+    ''' <summary>The percentage as text; setInProgressStatus adds the sign.</summary>
+    Private Function formatPercent(ByVal percent As Long) As String
+        Return percent.ToString
+    End Function
+
     Private Function xVideoType(ByVal downloadType As Integer) As String
         Return If(downloadType = 0, "Ready", "Failed")
     End Function

@@ -69,6 +69,23 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
+    Public Sub ProgressShowsPercentSpeedAndBar()
+        Serve("progress.example.test", "watch.html", "<title>Progress</title><a href=""p.flv"">x</a>")
+        Serve("progress.example.test", "p.flv", New Byte(2047) {})
+        Dim form As main = OpenMain()
+        simultaneousDownload = 0
+        Dim entry As videoCls = Download(form, "http://progress.example.test/watch.html")
+        Member(form, "setInProgressStatus", entry.ItemID, "1", ".flv", 2097152.0, 1048576.0, 50, 50.0, 0, 2048)
+        Dim row As ListViewItem = form.ListView1.Items(0)
+        Assert.EndsWith("(50 %)", row.SubItems(1).Text)
+        Assert.Equal("2 KB/s", row.SubItems(3).Text)
+        Assert.Equal(50, DirectCast(Member(form, "pButtonProgress"), ButtonProgress())(1).Value)
+        Assert.Equal(50, entry.downloadProgress)
+        simultaneousDownload = 2
+        CloseMain(form)
+    End Sub
+
+    <Fact>
     Public Sub SameLinkAgainOpensRegistrationForUnregisteredUser()
         Serve("twice.example.test", "watch.html", "<title>Twice</title><a href=""t.flv"">x</a>")
         Serve("twice.example.test", "t.flv", New Byte(2047) {})

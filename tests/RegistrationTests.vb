@@ -22,6 +22,7 @@ Public Class RegistrationTests
 
     <Fact>
     Public Sub LicenceServerRefusesAndNothingIsSaved()
+        Init()
         readConfig.writeValue(GlobalValue.PRODUCT_REG_NAME, GlobalValue.USEREMAIL_NAME, "saved@example.test")
         readConfig.writeValue(GlobalValue.PRODUCT_REG_NAME, GlobalValue.USERKEY_NAME, "SAVEDKEY")
         Dim form As main = OpenMain()
