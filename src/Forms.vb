@@ -32,20 +32,22 @@ Public Class getFFMpegABaseURL
     End Sub
 End Class
 
-''' <summary>Clipboard monitor window (Tools menu).</summary>
+''' <summary>Clipboard monitor window (Tools menu): its check box turns main's clipboard watch on and off.</summary>
 Public Class ClipReg
     Inherits Form
+    Friend WithEvents CheckBox1 As New CheckBox With {.Text = "Clipboard monitor", .AutoSize = True, .Location = New Point(12, 12)}
 
     Public Sub New()
         Text = "Clipboard monitor"
+        ClientSize = New Size(240, 45)
+        Controls.Add(CheckBox1)
     End Sub
-End Class
 
-''' <summary>Clipboard control window (Tools menu).</summary>
-Public Class ClipperControl
-    Inherits Form
+    Private Sub ClipReg_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        CheckBox1.Checked = My.Forms.main.brokentimer.Enabled
+    End Sub
 
-    Public Sub New()
-        Text = "Clipboard control"
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBox1.CheckedChanged
+        My.Forms.main.brokentimer.Enabled = CheckBox1.Checked
     End Sub
 End Class

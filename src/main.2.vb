@@ -789,6 +789,9 @@ Partial Class main
         AddHandler Me.linkstatuslabel.Click, AddressOf Me.becomeVIP
         AddHandler Me.add.Click, AddressOf Me.AddFromClipBoard_ToolStripItem_Click
         AddHandler Me.remove.Click, AddressOf Me.deleteFromDownloadList
+        AddHandler Me.arr7.Click, AddressOf Me.SpyClipboard
+        AddHandler Me.arr9.Click, AddressOf Me.qx
+        AddHandler Me.pro.Click, AddressOf Me.Editinfo
         AddHandler Me.DismissAllToolStripMenuItem.Click, AddressOf Me.DismissFailedDownloads
         AddHandler Me.ClearItemsListBox.Click, AddressOf Me.clearcurrentLink
         AddHandler Me.CopyItemURLToClipboard.Click, AddressOf Me.ShowUnhandlerClipboardURLs

@@ -206,7 +206,7 @@ Partial Public Class main
             lastFormat = DEFAULT_TITLE
         End If
 
-        urltextbox.Text = lastFormat
+        res.Text = lastFormat
 
         'Chiavi integer
         val1 = readConfig.readValue(STRING_CONFIG, SIMULTANEOUS_DOWNLOAD, String.Empty) ' download simultanei

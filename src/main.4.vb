@@ -472,9 +472,8 @@ Partial Public Class main
                                         TotalDownloads(n).ci()
                                         Return
                                     End If
-                                    ' File.Move throws when the destination exists. The outer
-                                    ' Catch then ends the whole pass, and bp stays set so the
-                                    ' rename is tried again on the next pass.
+                                    ' bq is a name that no file of its folder takes (videoCls),
+                                    ' so File.Move finds its destination free.
                                     If TotalDownloads(n).bp Then
                                         File.Move(TotalDownloads(n).savePath, TotalDownloads(n).bq)
                                         TotalDownloads(n).savePath = TotalDownloads(n).bq
@@ -714,7 +713,7 @@ ExitHandler:
 
         Finally
             changeStateMultiple(True)
-
+            btn_resume.Tag = Nothing
         End Try
     End Sub
 

@@ -305,12 +305,12 @@ Partial Public Class main
                     End If
                 End If
 
+                ' While the batch runs, the same button stops it (rd clears it at its end).
+                btn_resume.Tag = eStop
                 ' Each start makes a new thread, so rd runs off the UI thread.
                 clipboardSupportedFormatsThread = New Thread(AddressOf rd)
                 clipboardSupportedFormatsThread.Name = "clipboardSupportedFormatsThread"
                 clipboardSupportedFormatsThread.Start()
-                ' While the batch runs, the same button stops it.
-                btn_resume.Tag = eStop
             End If
         End If
     End Sub
@@ -510,7 +510,7 @@ Partial Public Class main
     End Sub
 
     Private Sub ClipperControlButton(ByVal sender As Object, ByVal e As EventArgs)
-        ClipperControl.Show()
+        ManualURL.Show()
     End Sub
 
     Private Sub changeSaveLocation(ByVal sender As Object, ByVal e As EventArgs)

@@ -115,12 +115,24 @@ Public Class videoCls
         If deleteFile Then
             File.Delete(downloadClient.co)
         ElseIf Not stopping Then
-            bq = savePath
+            bq = freeName()
             bz = True
             bp = True
             downloadStatus = 2
         End If
     End Sub
+
+    ''' <summary>savePath, or the first "name (n).ext" beside it that no file takes.</summary>
+    Private Function freeName() As String
+        Dim extension As String = Path.GetExtension(savePath)
+        Dim name As String = savePath
+        Dim n As Integer = 1
+        Do While File.Exists(name)
+            n += 1
+            name = savePath.Substring(0, savePath.Length - extension.Length) & " (" & n & ")" & extension
+        Loop
+        Return name
+    End Function
 
     ''' <summary>Ends the transfer, if one runs.</summary>
     Public Sub stopDownload()
@@ -146,7 +158,8 @@ Public Class videoCls
             deleteFile = value
             If value Then
                 bm = True
-                For Each file As String In {savePath, downloadClient.co}
+                ' savePath is only the name the file will get until bz is set.
+                For Each file As String In {If(bz, savePath, String.Empty), downloadClient.co}
                     If file <> String.Empty AndAlso IO.File.Exists(file) Then IO.File.Delete(file)
                 Next
             End If

@@ -22,12 +22,29 @@ Public Class DownloadTests
         Serve("www.example.test", "watch.html", "<html><title>Clip one</title><a href=""clip1.flv"">x</a></html>")
         Serve("www.example.test", "clip1.flv", clip)
         Dim form As main = OpenMain()
-        Dim entry As videoCls = Download(form, "http://www.example.test/watch.html")
+        Dim entry As videoCls = Download(form, "www.example.test/watch.html")
         Assert.True(WaitUntil(Function() entry.StatusVariable = 10, 30))
         Assert.Equal("Clip one", form.ListView1.Items(0).Text)
         Assert.Equal(gn, form.ListView1.Items(0).SubItems(1).Text)
         Assert.Equal(clip, File.ReadAllBytes(entry.savePath))
         Assert.StartsWith(SaveFolder & "Clip one", entry.savePath)
+        CloseMain(form)
+    End Sub
+
+    <Fact>
+    Public Sub SameTitleTwiceGivesTwoFiles()
+        Serve("same.example.test", "a.html", "<title>Same title</title><a href=""a.flv"">x</a>")
+        Serve("same.example.test", "b.html", "<title>Same title</title><a href=""b.flv"">x</a>")
+        Serve("same.example.test", "a.flv", New Byte(2047) {})
+        Serve("same.example.test", "b.flv", Enumerable.Repeat(CByte(7), 2048).ToArray())
+        Dim form As main = OpenMain()
+        Dim first As videoCls = Download(form, "http://same.example.test/a.html")
+        Assert.True(WaitUntil(Function() first.StatusVariable = 10, 30))
+        Dim second As videoCls = Download(form, "http://same.example.test/b.html")
+        Assert.True(WaitUntil(Function() second.StatusVariable = 10, 30))
+        Assert.Equal(New Byte(2047) {}, File.ReadAllBytes(first.savePath))
+        Assert.Equal(Enumerable.Repeat(CByte(7), 2048).ToArray(), File.ReadAllBytes(second.savePath))
+        Assert.StartsWith(SaveFolder & "Same title (2)", second.savePath)
         CloseMain(form)
     End Sub
 

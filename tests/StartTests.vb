@@ -6,6 +6,7 @@ Public Class StartTests
         Assert.Equal(19, form.res.Items.Count)
         Assert.Equal("default", form.ToolStripDropDownButton1.Text)
         Assert.Equal(SaveFolder, form.savetext.Text)
+        Assert.Equal(String.Empty, form.urltextbox.Text)
         CloseMain(form)
         Assert.True(form.IsDisposed)
     End Sub

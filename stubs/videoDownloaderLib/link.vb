@@ -59,6 +59,7 @@ Namespace videoDownloaderLib
         Private Sub findLink(ByVal url As String)
             Dim title As String = String.Empty
             Dim found As String = String.Empty
+            Dim address As String = If(url.Contains("://"), url, "http://" & url)
             Try
                 Dim client As New WebClient()
                 If isUsingProxy = 1 AndAlso proxyName <> String.Empty Then
@@ -66,11 +67,11 @@ Namespace videoDownloaderLib
                     If proxyUser <> String.Empty Then proxy.Credentials = New NetworkCredential(proxyUser, String.Empty)
                     client.Proxy = proxy
                 End If
-                Dim page As String = client.DownloadString(url)
+                Dim page As String = client.DownloadString(address)
                 Dim m As Match = Regex.Match(page, "<title>\s*(.*?)\s*</title>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
                 If m.Success Then title = WebUtility.HtmlDecode(m.Groups(1).Value)
                 m = Regex.Match(page, "(?:href|src|file)\s*=\s*[""']?([^""'\s>]+\.(?:flv|mp4|webm|avi|mov|3gp|mkv|wmv|m4v|mpg)(?:\?[^""'\s>]*)?)", RegexOptions.IgnoreCase)
-                If m.Success Then found = New Uri(New Uri(url), WebUtility.HtmlDecode(m.Groups(1).Value)).AbsoluteUri
+                If m.Success Then found = New Uri(New Uri(address), WebUtility.HtmlDecode(m.Groups(1).Value)).AbsoluteUri
             Catch ex As Exception
             End Try
             Try
