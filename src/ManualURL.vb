@@ -95,11 +95,11 @@ Public Class ManualURL
 
         filepath11 = sfd1.FileNames(0).ToString
         Try
-            ' The file is opened in append mode, so saving to an existing file adds to its end
-            ' instead of replacing it.
-            sw = New StreamWriter(filepath11, True)
+            ' The save dialog has already asked before an existing file is replaced.
+            sw = New StreamWriter(filepath11, False)
         Catch
             MessageBox.Show(kq(84131000))
+            Exit Sub
         End Try
 
         Try

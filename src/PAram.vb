@@ -26,11 +26,15 @@ Public Class PAram
         End If
 
         ' Byte to MB
-        maxdownload.Text = gMaxbyte & " MB"
+        For Each entry As String In maxdownload.Items
+            If megabytes(entry) = gMaxbyte Then maxdownload.Text = entry
+        Next
         ' On a DropDownList, setting Text selects only an item whose text matches exactly. A
         ' selection made here raises SelectedIndexChanged, which writes the value back to the
         ' settings file.
-        maxconvert.Text = gMaxConverytToFile & " MB"
+        For Each entry As String In maxconvert.Items
+            If megabytes(entry) = gMaxConverytToFile Then maxconvert.Text = entry
+        Next
 
         ' A missing key is stored as "0" before it is read.
         If readConfig.readValue(AllVideoDownloaderRegIniFile, "Information", "") = "" Then
@@ -79,9 +83,7 @@ Public Class PAram
     End Sub
 
     Private Sub maxconvert_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maxconvert.SelectedIndexChanged
-        ' Val keeps only the leading number and drops the unit: "500 MB" gives 500, "1.5 Gb" gives
-        ' 1.5, "3GB" gives 3.
-        gMaxConverytToFile = Val(maxconvert.Text)
+        gMaxConverytToFile = megabytes(maxconvert.Text)
         readConfig.writeValue(AllVideoDownloaderRegIniFile, "MaxconverytoFile", gMaxConverytToFile.ToString.Trim)
     End Sub
 
@@ -94,9 +96,17 @@ Public Class PAram
     End Sub
 
     Private Sub maxdownload_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles maxdownload.SelectedIndexChanged
-        gMaxbyte = Val(maxdownload.Text)
+        gMaxbyte = megabytes(maxdownload.Text)
         readConfig.writeValue(AllVideoDownloaderRegIniFile, "Maxbyte", gMaxbyte.ToString.Trim)
     End Sub
+
+    ' The megabytes of an entry: a Gb entry counts 1024 each.
+    Private Function megabytes(ByVal entry As String) As Double
+        ' Val keeps only the leading number and drops the unit: "500 MB" gives 500, "1.5 Gb" gives
+        ' 1.5, "3GB" gives 3.
+        If entry.ToLower.Contains("gb") Then Return Val(entry) * 1024
+        Return Val(entry)
+    End Function
 
     Private Sub PAram_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs)
 

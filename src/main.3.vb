@@ -806,10 +806,13 @@ Partial Public Class main
 
 
             'Clean up
+            focusBrush.Dispose()
             focusBrush2.Dispose()
             backBrush.Dispose()
             foreBrush.Dispose()
             foreBrush2.Dispose()
+            fontTitle.Dispose()
+            font2.Dispose()
 
 
             focusBrush2 = Nothing

@@ -472,8 +472,9 @@ Partial Public Class main
                                         TotalDownloads(n).ci()
                                         Return
                                     End If
-                                    ' bq is a name that no file of its folder takes (videoCls),
-                                    ' so File.Move finds its destination free.
+                                    ' bq is a name that no file of its folder and no other entry
+                                    ' still to be moved takes (videoCls), so File.Move finds its
+                                    ' destination free.
                                     If TotalDownloads(n).bp Then
                                         File.Move(TotalDownloads(n).savePath, TotalDownloads(n).bq)
                                         TotalDownloads(n).savePath = TotalDownloads(n).bq
@@ -712,6 +713,7 @@ ExitHandler:
         Catch ex As Exception
 
         Finally
+            qc = False
             changeStateMultiple(True)
             btn_resume.Tag = Nothing
         End Try

@@ -105,6 +105,7 @@ Partial Public Class main
                 Return False
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
     End Function
@@ -397,7 +398,7 @@ Partial Public Class main
                     If fname.Length > 255 Then
                         fname = fname.Substring(0, 255)
                     End If
-                    fname.Trim()
+                    fname = fname.Trim()
 
                     ' toFileName returns empty for Nothing or for names made only of spaces and
                     ' dots, and such names become "unnamed".
@@ -559,7 +560,7 @@ Partial Public Class main
             If vidName.Length > 255 Then
                 vidName = vidName.Substring(0, 255)
             End If
-            vidName.Trim()
+            vidName = vidName.Trim()
 
             If vidName.Length = 0 Then
                 vidName = "unnamed"
@@ -616,9 +617,11 @@ Partial Public Class main
                     End If
                 End If
             Next
+            ' An id that no entry holds any more (the list was cleared) ends here.
+            If find = TotalDownloads.Length Then Exit Sub
             Dim FILDT As New IO.FileInfo(TotalDownloads(find).savePath)
             ' A partial file under 1024 bytes is deleted; a larger one is kept.
-            If FILDT.Length < 1024 Then
+            If FILDT.Exists AndAlso FILDT.Length < 1024 Then
                 IO.File.Delete(TotalDownloads(find).savePath)
             End If
             adaptStatus(id, 4, xVideoType(downloadType), lblPriorError, TotalDownloads(find).downloadProgress, inProgressColor, String.Empty)

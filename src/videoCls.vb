@@ -16,6 +16,7 @@ Public Class videoCls
 
     Public Shared ReadOnly DefaultVideoDownloadDirectory As String = ConfigPath & "downloads" & InternalBackSlash
     Private Shared lastId As Integer
+    Private Shared ReadOnly waitingToMove As New List(Of videoCls)
 
     Public Event progressChanged(ByVal id As String, ByVal downloadStatus As String, ByVal videoType As String, ByVal ihd As Double, ByVal maxwidth As Double, ByVal kilobyte As Integer, ByVal download As Double, ByVal forgivenness As Integer, ByVal ksbtye As Integer)
     Public Event downloadDone(ByVal id As String, ByVal downlink As String, ByVal downloadType As Integer)
@@ -115,19 +116,24 @@ Public Class videoCls
         If deleteFile Then
             File.Delete(downloadClient.co)
         ElseIf Not stopping Then
-            bq = freeName()
             bz = True
-            bp = True
+            SyncLock waitingToMove
+                bq = freeName()
+                bp = True
+                waitingToMove.Add(Me)
+            End SyncLock
             downloadStatus = 2
         End If
     End Sub
 
-    ''' <summary>savePath, or the first "name (n).ext" beside it that no file takes.</summary>
+    ''' <summary>savePath, or the first "name (n).ext" beside it that no file, and no entry still
+    ''' to be moved, takes.</summary>
     Private Function freeName() As String
+        waitingToMove.RemoveAll(Function(other) Not other.bp)
         Dim extension As String = Path.GetExtension(savePath)
         Dim name As String = savePath
         Dim n As Integer = 1
-        Do While File.Exists(name)
+        Do While File.Exists(name) OrElse waitingToMove.Exists(Function(other) other.bq = name)
             n += 1
             name = savePath.Substring(0, savePath.Length - extension.Length) & " (" & n & ")" & extension
         Loop

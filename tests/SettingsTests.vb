@@ -10,7 +10,8 @@ Public Class SettingsTests
         Dim proxy As String = New Uri(Environment.GetEnvironmentVariable("http_proxy")).Authority
         Dim form As main = OpenMain()
         Dim prefs As PAram = Preferences(form)
-        prefs.maxdownload.Text = "50 MB"
+        prefs.maxdownload.Text = "1.5 Gb"
+        prefs.maxconvert.Text = "50 MB"
         prefs.cbInformation.Checked = True
         prefs.CheckProxy.Checked = True
         prefs.proxyName.Text = proxy
@@ -21,7 +22,8 @@ Public Class SettingsTests
         form = OpenMain()
         Assert.Equal(1, form.myDownloader.isUsingProxy)
         prefs = Preferences(form)
-        Assert.Equal("50 MB", prefs.maxdownload.Text)
+        Assert.Equal("1.5 Gb", prefs.maxdownload.Text)
+        Assert.Equal("50 MB", prefs.maxconvert.Text)
         Assert.True(prefs.cbInformation.Checked)
         Assert.True(prefs.CheckProxy.Checked)
         Assert.Equal(proxy, prefs.proxyName.Text)
