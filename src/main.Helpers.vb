@@ -1,8 +1,8 @@
 Imports System.IO
 
 ''' <summary>
-''' What the pieces of main use and none of them holds: the download list, the start-up steps,
-''' the quality presets and the small helpers of the list.
+''' The download list, the start-up steps, the quality presets and the small helpers of the
+''' list.
 ''' </summary>
 Partial Public Class main
 
