@@ -628,22 +628,22 @@ Partial Public Class main
         End If
     End Sub
 
-    Private Sub setInProgressStatus(ByVal id As String, ByVal downloadStatus As String, ByVal videoType As String, ByVal ihd As Double, ByVal maxwidth As Double, ByVal kilobyte As Integer, ByVal download As Double, ByVal forgivenness As Integer, ByVal ksbtye As Integer)
+    Private Sub setInProgressStatus(ByVal id As String, ByVal downloadStatus As String, ByVal videoType As String, ByVal totalBytes As Double, ByVal receivedBytes As Double, ByVal progress As Integer, ByVal percent As Double, ByVal forgivenness As Integer, ByVal bytesPerSecond As Integer)
         Dim contaloop As Integer
         For contaloop = 0 To TotalDownloads.Length - 1
             If Not (TotalDownloads(contaloop) Is Nothing) Then
                 If TotalDownloads(contaloop).ItemID = id Then
-                    ' ihd is stored as the remaining size and maxwidth as the total size. The
-                    ' label shows maxwidth first, then ihd.
-                    TotalDownloads(contaloop).downloadRemainingVideoSize = CLng(ihd)
-                    TotalDownloads(contaloop).downloadVideoSize = CLng(maxwidth)
-                    TotalDownloads(contaloop).downloadProgress = kilobyte
+                    ' totalBytes goes to downloadRemainingVideoSize and receivedBytes to
+                    ' downloadVideoSize. The label shows receivedBytes first, then totalBytes.
+                    TotalDownloads(contaloop).downloadRemainingVideoSize = CLng(totalBytes)
+                    TotalDownloads(contaloop).downloadVideoSize = CLng(receivedBytes)
+                    TotalDownloads(contaloop).downloadProgress = progress
                     Exit For
                 End If
             End If
         Next contaloop
 
-        adaptStatus(id, 0, qu(CLng(maxwidth)) + " / " + qu(CLng(ihd)) + " (" + formatPercent(CLng(download)) + " %)", qt(CLng(ihd), CLng(maxwidth)), yt(CLng(ihd), CLng(maxwidth)), inProgressColor, formatSpeed(ksbtye))
+        adaptStatus(id, 0, qu(CLng(receivedBytes)) + " / " + qu(CLng(totalBytes)) + " (" + formatPercent(CLng(percent)) + " %)", qt(CLng(totalBytes), CLng(receivedBytes)), yt(CLng(totalBytes), CLng(receivedBytes)), inProgressColor, formatSpeed(bytesPerSecond))
     End Sub
 
     Private Sub deleteFromDownloadList(ByVal sender As Object, ByVal e As EventArgs)

@@ -190,7 +190,7 @@ Partial Public Class main
             Else
                 olvi = New ListViewItem
                 olvi.Text = poDownload.videoName
-                ' Rows are found later by comparing Tag with bf, so bf must differ between
+                ' Rows are found later by comparing Tag with ItemID, so ItemID must differ between
                 ' entries.
                 olvi.Tag = poDownload.ItemID
                 olvi.ImageIndex = 3
@@ -242,8 +242,8 @@ Partial Public Class main
 
         For n = 0 To TotalDownloads.Length - 1
             If TotalDownloads(n) IsNot Nothing Then
-                ' Only an entry with the same id and bm False counts; empty slots are skipped.
-                If TotalDownloads(n).ay = psVideoId And Not TotalDownloads(n).bm Then
+                ' Only an entry with the same id and isRemoved False counts; empty slots are skipped.
+                If TotalDownloads(n).pageURL = psVideoId And Not TotalDownloads(n).isRemoved Then
                     isURLinDownloadList = True
                     Exit For
                 End If
@@ -346,17 +346,17 @@ Partial Public Class main
             For n = 0 To TotalDownloads.Length - 1
                 If qc Then Exit Sub
                 If TotalDownloads(n) IsNot Nothing Then
-                    If TotalDownloads(n).bm And TotalDownloads(n).bn = False Then
+                    If TotalDownloads(n).isRemoved And TotalDownloads(n).rowRemoved = False Then
                         Dim m2 As Integer
                         For m2 = 0 To ListView1.Items.Count - 1
                             If TotalDownloads(n).ItemID = ListView1.Items(m2).Tag Then
 
                                 ListView1.Items(m2).Remove()
-                                TotalDownloads(n).bn = True
+                                TotalDownloads(n).rowRemoved = True
 
                                 qt(m2) ''Remove the progress bar for this item
                                 ' Removing a row shifts every later row index and bar slot, so the
-                                ' scan starts again from the first entry. bn is set first, so the
+                                ' scan starts again from the first entry. rowRemoved is set first, so the
                                 ' same entry cannot match again and the restarts end.
                                 GoTo 1
                             End If
@@ -382,7 +382,7 @@ Partial Public Class main
             For n = 0 To TotalDownloads.Length - 1
                 If qc Then Exit Sub
                 If TotalDownloads(n) IsNot Nothing Then
-                    If TotalDownloads(n).StatusVariable = 1 And TotalDownloads(n).bd = False Then
+                    If TotalDownloads(n).StatusVariable = 1 And TotalDownloads(n).hasFailed = False Then
                         mindex = mindex + 1
                     End If
                 End If
@@ -395,8 +395,8 @@ Partial Public Class main
                 For n = 0 To TotalDownloads.Length - 1
                     If qc Then Exit Sub
                     If TotalDownloads(n) IsNot Nothing Then
-                        If TotalDownloads(n).StatusVariable = 0 And TotalDownloads(n).bd = False Then
-                            TotalDownloads(n).cb()
+                        If TotalDownloads(n).StatusVariable = 0 And TotalDownloads(n).hasFailed = False Then
+                            TotalDownloads(n).checkLink()
                             Exit For
                         End If
                     End If
@@ -412,7 +412,7 @@ Partial Public Class main
                         Continue For
                     End If
                     Dim m2 As Integer
-                    If TotalDownloads(n).bn = False Then
+                    If TotalDownloads(n).rowRemoved = False Then
 
                         mreceived = 0
                         mbyteRead = 0
@@ -425,11 +425,11 @@ Partial Public Class main
 
                                 If TotalDownloads(n).StatusVariable = 2 Then
                                     If TotalDownloads(n).downloadStatus = 2 Then
-                                        ' When bz is set, the path is refreshed from
+                                        ' When transferred is set, the path is refreshed from
                                         ' downloadClient before the size check, so the size is
                                         ' read from the current file.
-                                        If TotalDownloads(n).bz Then
-                                            TotalDownloads(n).savePath = TotalDownloads(n).downloadClient.co
+                                        If TotalDownloads(n).transferred Then
+                                            TotalDownloads(n).savePath = TotalDownloads(n).downloadClient.tempPath
                                         End If
 
                                         ' A missing file is given 1024 bytes, the smallest size
@@ -458,7 +458,7 @@ Partial Public Class main
 
                                     ElseIf TotalDownloads(n).downloadStatus = 1 Then
 
-                                        adaptStatus(TotalDownloads(n).ItemID, 1, go & " of " & TotalDownloads(n).bv & r.kq(84118960), TotalDownloads(n).downloadProgress.ToString & r.kq(84118973), TotalDownloads(n).downloadProgress.ToString, inProgressColor, "info: do a right click on an item of link list to see available options")
+                                        adaptStatus(TotalDownloads(n).ItemID, 1, go & " of " & TotalDownloads(n).sizeKB & r.kq(84118960), TotalDownloads(n).downloadProgress.ToString & r.kq(84118973), TotalDownloads(n).downloadProgress.ToString, inProgressColor, "info: do a right click on an item of link list to see available options")
 
                                     Else
                                         adaptStatus(TotalDownloads(n).ItemID, 3, gq, String.Empty, 100, divxProgressColor, String.Empty)
@@ -466,26 +466,26 @@ Partial Public Class main
                                     End If
 
                                     ' At most one entry starts per pass. The Return ends the pass
-                                    ' right after ci, and Finally still clears qe.
+                                    ' right after startTransfer, and Finally still clears qe.
                                     If mcounter < simultaneousDownload AndAlso (TotalDownloads(n).downloadStatus = 0 And Not My.Forms.ManualURL.Visible) Then
                                         TotalDownloads(n).downloadStatus = 1
-                                        TotalDownloads(n).ci()
+                                        TotalDownloads(n).startTransfer()
                                         Return
                                     End If
-                                    ' bq is a name that no file of its folder and no other entry
+                                    ' finalPath is a name that no file of its folder and no other entry
                                     ' still to be moved takes (videoCls), so File.Move finds its
                                     ' destination free.
-                                    If TotalDownloads(n).bp Then
-                                        File.Move(TotalDownloads(n).savePath, TotalDownloads(n).bq)
-                                        TotalDownloads(n).savePath = TotalDownloads(n).bq
-                                        TotalDownloads(n).bp = False
+                                    If TotalDownloads(n).mustMove Then
+                                        File.Move(TotalDownloads(n).savePath, TotalDownloads(n).finalPath)
+                                        TotalDownloads(n).savePath = TotalDownloads(n).finalPath
+                                        TotalDownloads(n).mustMove = False
                                     End If
                                 ElseIf TotalDownloads(n).StatusVariable = 6 Then
-                                    TotalDownloads(n).be = gr
-                                    TotalDownloads(n).bd = True
+                                    TotalDownloads(n).failReason = gr
+                                    TotalDownloads(n).hasFailed = True
                                     TotalDownloads(n).StatusVariable = 6
 
-                                    adaptStatus(TotalDownloads(n).ItemID, 4, TotalDownloads(n).be, 0, 0, divxProgressColor, String.Empty)
+                                    adaptStatus(TotalDownloads(n).ItemID, 4, TotalDownloads(n).failReason, 0, 0, divxProgressColor, String.Empty)
                                 End If
 
                             End If

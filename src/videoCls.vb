@@ -3,43 +3,44 @@ Imports System.Net
 Imports System.Threading
 
 ''' <summary>
-''' One download of the list. cb() checks the link (StatusVariable 1, then downloadDone: type 0
-''' link ready, 1 failed); ci() transfers the file over HTTP into a temporary file (downloadClient.co)
-''' of DefaultVideoDownloadDirectory, reporting progressChanged; at its end downloadStatus is 2 and
-''' bz, bp and bq tell main's timer loop to take the file from there to savePath.
+''' One download of the list. checkLink() checks the link (StatusVariable 1, then downloadDone:
+''' type 0 link ready, 1 failed); startTransfer() transfers the file over HTTP into a temporary
+''' file (downloadClient.tempPath) of DefaultVideoDownloadDirectory, reporting progressChanged; at
+''' its end downloadStatus is 2 and transferred, mustMove and finalPath tell main's timer loop to
+''' take the file from there to savePath.
 ''' </summary>
 Public Class videoCls
 
     Public Class client
-        Public co As String = String.Empty
+        Public tempPath As String = String.Empty
     End Class
 
     Public Shared ReadOnly DefaultVideoDownloadDirectory As String = ConfigPath & "downloads" & InternalBackSlash
     Private Shared lastId As Integer
     Private Shared ReadOnly waitingToMove As New List(Of videoCls)
 
-    Public Event progressChanged(ByVal id As String, ByVal downloadStatus As String, ByVal videoType As String, ByVal ihd As Double, ByVal maxwidth As Double, ByVal kilobyte As Integer, ByVal download As Double, ByVal forgivenness As Integer, ByVal ksbtye As Integer)
+    Public Event progressChanged(ByVal id As String, ByVal downloadStatus As String, ByVal videoType As String, ByVal totalBytes As Double, ByVal receivedBytes As Double, ByVal progress As Integer, ByVal percent As Double, ByVal forgivenness As Integer, ByVal bytesPerSecond As Integer)
     Public Event downloadDone(ByVal id As String, ByVal downlink As String, ByVal downloadType As Integer)
 
     Public ItemID As String = "video" & Interlocked.Increment(lastId).ToString()
     Public videoName As String = String.Empty
     Public downloadLink As String = String.Empty
     Public savePath As String = String.Empty
-    Public ay As String = String.Empty ' page the video was found on
+    Public pageURL As String = String.Empty ' page the video was found on
     Public StatusVariable As Integer
     Public downloadStatus As Integer
     Public isCanceled As Boolean
     Public downloadProgress As Integer
     Public downloadRemainingVideoSize As Long
     Public downloadVideoSize As Long
-    Public bm As Boolean ' removed: the row goes on the next pass
-    Public bn As Boolean ' its row is gone
-    Public bd As Boolean ' failed
-    Public be As String = String.Empty ' why it failed
-    Public bz As Boolean ' the file is in downloadClient.co
-    Public bp As Boolean ' it still has to move to bq
-    Public bq As String = String.Empty
-    Public bv As Long ' size in KB
+    Public isRemoved As Boolean ' removed: the row goes on the next pass
+    Public rowRemoved As Boolean ' its row is gone
+    Public hasFailed As Boolean ' failed
+    Public failReason As String = String.Empty ' why it failed
+    Public transferred As Boolean ' the file is in downloadClient.tempPath
+    Public mustMove As Boolean ' it still has to move to finalPath
+    Public finalPath As String = String.Empty
+    Public sizeKB As Long ' size in KB
     Public downloadClient As New client
     Private stopping As Boolean
     Private deleteFile As Boolean
@@ -48,7 +49,7 @@ Public Class videoCls
         downloadLink = link
         videoName = name
         savePath = path
-        ay = originalURL
+        pageURL = originalURL
     End Sub
 
     Public Sub addVideo(ByVal file As String, ByVal title As String, ByVal path As String, ByVal originalURL As String)
@@ -56,7 +57,7 @@ Public Class videoCls
     End Sub
 
     ''' <summary>Checks the link off the UI thread.</summary>
-    Public Sub cb()
+    Public Sub checkLink()
         StatusVariable = 1
         run(Sub()
                 Dim request As WebRequest = WebRequest.Create(downloadLink)
@@ -66,7 +67,7 @@ Public Class videoCls
     End Sub
 
     ''' <summary>Starts the transfer off the UI thread.</summary>
-    Public Sub ci()
+    Public Sub startTransfer()
         run(AddressOf transfer, -1)
     End Sub
 
@@ -76,7 +77,7 @@ Public Class videoCls
                                      Try
                                          work()
                                      Catch ex As Exception
-                                         be = ex.Message
+                                         failReason = ex.Message
                                          If downloadStatus = 1 Then downloadStatus = 0
                                          result = 1
                                      End Try
@@ -93,14 +94,14 @@ Public Class videoCls
 
     Private Sub transfer()
         Directory.CreateDirectory(DefaultVideoDownloadDirectory)
-        downloadClient.co = DefaultVideoDownloadDirectory & ItemID & "." & Path.GetFileName(savePath)
+        downloadClient.tempPath = DefaultVideoDownloadDirectory & ItemID & "." & Path.GetFileName(savePath)
         Dim request As WebRequest = WebRequest.Create(downloadLink)
-        Using response As WebResponse = request.GetResponse(), input As Stream = response.GetResponseStream(), output As New FileStream(downloadClient.co, FileMode.Create)
+        Using response As WebResponse = request.GetResponse(), input As Stream = response.GetResponseStream(), output As New FileStream(downloadClient.tempPath, FileMode.Create)
             Dim total As Long = response.ContentLength
             Dim received As Long = 0
             Dim buffer(65535) As Byte
             Dim started As DateTime = DateTime.Now
-            bv = Math.Max(total, 0) \ 1024
+            sizeKB = Math.Max(total, 0) \ 1024
             Do
                 If stopping Then Exit Do
                 Dim count As Integer = input.Read(buffer, 0, buffer.Length)
@@ -114,12 +115,12 @@ Public Class videoCls
             Loop
         End Using
         If deleteFile Then
-            File.Delete(downloadClient.co)
+            File.Delete(downloadClient.tempPath)
         ElseIf Not stopping Then
-            bz = True
+            transferred = True
             SyncLock waitingToMove
-                bq = freeName()
-                bp = True
+                finalPath = freeName()
+                mustMove = True
                 waitingToMove.Add(Me)
             End SyncLock
             downloadStatus = 2
@@ -129,11 +130,11 @@ Public Class videoCls
     ''' <summary>savePath, or the first "name (n).ext" beside it that no file, and no entry still
     ''' to be moved, takes.</summary>
     Private Function freeName() As String
-        waitingToMove.RemoveAll(Function(other) Not other.bp)
+        waitingToMove.RemoveAll(Function(other) Not other.mustMove)
         Dim extension As String = Path.GetExtension(savePath)
         Dim name As String = savePath
         Dim n As Integer = 1
-        Do While File.Exists(name) OrElse waitingToMove.Exists(Function(other) other.bq = name)
+        Do While File.Exists(name) OrElse waitingToMove.Exists(Function(other) other.finalPath = name)
             n += 1
             name = savePath.Substring(0, savePath.Length - extension.Length) & " (" & n & ")" & extension
         Loop
@@ -152,7 +153,7 @@ Public Class videoCls
     End Sub
 
     Public Sub removeMe()
-        bm = True
+        isRemoved = True
     End Sub
 
     ''' <summary>Set: the entry leaves the list and its file is deleted.</summary>
@@ -163,9 +164,9 @@ Public Class videoCls
         Set(ByVal value As Boolean)
             deleteFile = value
             If value Then
-                bm = True
-                ' savePath is only the name the file will get until bz is set.
-                For Each file As String In {If(bz, savePath, String.Empty), downloadClient.co}
+                isRemoved = True
+                ' savePath is only the name the file will get until transferred is set.
+                For Each file As String In {If(transferred, savePath, String.Empty), downloadClient.tempPath}
                     If file <> String.Empty AndAlso IO.File.Exists(file) Then IO.File.Delete(file)
                 Next
             End If
@@ -175,7 +176,7 @@ Public Class videoCls
     ''' <summary>The links of this entry not downloaded yet.</summary>
     Public Function GetPendingURLs() As String
         If downloadStatus = 2 Then Return String.Empty
-        Return ay & vbCrLf & downloadLink
+        Return pageURL & vbCrLf & downloadLink
     End Function
 
 End Class

@@ -9,7 +9,7 @@ Public Class DownloadTests
         form.btn_download.PerformClick()
         Dim entry As videoCls = Nothing
         Assert.True(WaitUntil(Function()
-                                  entry = Entries(form).FirstOrDefault(Function(v) v IsNot Nothing AndAlso v.ay = url)
+                                  entry = Entries(form).FirstOrDefault(Function(v) v IsNot Nothing AndAlso v.pageURL = url)
                                   Return entry IsNot Nothing AndAlso form.ListView1.Items.Cast(Of ListViewItem).Any(Function(i) i.Tag = entry.ItemID)
                               End Function, 20))
         Return entry
@@ -56,9 +56,9 @@ Public Class DownloadTests
         Dim form As main = OpenMain()
         Dim small As videoCls = Download(form, "http://small.example.test/watch.html")
         Dim gone As videoCls = Download(form, "http://gone.example.test/watch.html")
-        Assert.True(WaitUntil(Function() small.StatusVariable = 11 AndAlso gone.bd, 30))
+        Assert.True(WaitUntil(Function() small.StatusVariable = 11 AndAlso gone.hasFailed, 30))
         Assert.False(File.Exists(small.savePath))
-        Assert.False(File.Exists(small.downloadClient.co))
+        Assert.False(File.Exists(small.downloadClient.tempPath))
         Assert.Equal(6, gone.StatusVariable)
         Dim goneRow As ListViewItem = form.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Tag = gone.ItemID)
         Assert.Equal(4, goneRow.ImageIndex)

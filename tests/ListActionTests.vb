@@ -12,7 +12,7 @@ Public Class ListActionTests
     Private Shared Function Failed(ByVal form As main) As videoCls
         Serve("actions.example.test", "failed.html", "<title>failed</title><a href=""missing.flv"">x</a>")
         Dim entry As videoCls = DownloadTests.Download(form, "http://actions.example.test/failed.html")
-        Assert.True(WaitUntil(Function() entry.bd, 20))
+        Assert.True(WaitUntil(Function() entry.hasFailed, 20))
         Return entry
     End Function
 
