@@ -23,7 +23,7 @@ Public Class ManualURL
         ' Shown as a dialog (Resume), the caller starts the batch itself.
         If Not Me.Modal Then
             M = fileContainerNumber
-            t = New System.Threading.Thread(AddressOf M.rd)
+            t = New System.Threading.Thread(AddressOf M.downloadPendingLinks)
             t.Start()
         End If
         Me.Close()

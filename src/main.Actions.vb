@@ -306,10 +306,11 @@ Partial Public Class main
                     End If
                 End If
 
-                ' While the batch runs, the same button stops it (rd clears it at its end).
+                ' While the batch runs, the same button stops it (downloadPendingLinks clears it at
+                ' its end).
                 btn_resume.Tag = eStop
-                ' Each start makes a new thread, so rd runs off the UI thread.
-                clipboardSupportedFormatsThread = New Thread(AddressOf rd)
+                ' Each start makes a new thread, so downloadPendingLinks runs off the UI thread.
+                clipboardSupportedFormatsThread = New Thread(AddressOf downloadPendingLinks)
                 clipboardSupportedFormatsThread.Name = "clipboardSupportedFormatsThread"
                 clipboardSupportedFormatsThread.Start()
             End If
@@ -463,8 +464,9 @@ Partial Public Class main
 
     Public Sub adaptColumns()
         On Error Resume Next
-        ' Column 0 takes the width left by columns 1 to 3 minus 30 pixels, e.g. 800 - 100 - 120 -
-        ' 80 - 30 = 470. On Error Resume Next lets CreateNewProgressThread still run if this line fails.
+        ' Column 0 takes the width left by columns 1 to 3 minus 30 pixels, e.g. 800 - 100 - 120 - 80
+        ' - 30 = 470. On Error Resume Next lets CreateNewProgressThread still run if this line
+        ' fails.
         ListView1.Columns(0).Width = ListView1.Width - ListView1.Columns(1).Width - ListView1.Columns(2).Width - ListView1.Columns(3).Width - 30
         CreateNewProgressThread()
     End Sub
@@ -643,7 +645,7 @@ Partial Public Class main
             End If
         Next contaloop
 
-        adaptStatus(id, 0, qu(CLng(receivedBytes)) + " / " + qu(CLng(totalBytes)) + " (" + formatPercent(CLng(percent)) + " %)", qt(CLng(totalBytes), CLng(receivedBytes)), yt(CLng(totalBytes), CLng(receivedBytes)), inProgressColor, formatSpeed(bytesPerSecond))
+        adaptStatus(id, 0, megabytesText(CLng(receivedBytes)) + " / " + megabytesText(CLng(totalBytes)) + " (" + formatPercent(CLng(percent)) + " %)", percentText(CLng(totalBytes), CLng(receivedBytes)), percentValue(CLng(totalBytes), CLng(receivedBytes)), inProgressColor, formatSpeed(bytesPerSecond))
     End Sub
 
     Private Sub deleteFromDownloadList(ByVal sender As Object, ByVal e As EventArgs)

@@ -18,7 +18,7 @@ Partial Class main
         Me.ToolStripDropDownButton1 = New System.Windows.Forms.ToolStripDropDownButton
         Me.VideoDownloader_MenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.arr5 = New System.Windows.Forms.ToolStripSeparator
-        Me.qd = New System.Windows.Forms.ToolStripStatusLabel
+        Me.lbl_active_downloads_number = New System.Windows.Forms.ToolStripStatusLabel
         Me.tsl_status = New System.Windows.Forms.ToolStripStatusLabel
         Me.arr1 = New System.Windows.Forms.ToolStripStatusLabel
         Me.arr4 = New System.Windows.Forms.ToolStripStatusLabel
@@ -96,7 +96,7 @@ Partial Class main
         '
         'StatusStrip
         '
-        Me.StatusStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripDropDownButton1, Me.qd, Me.tsl_status, Me.arr1, Me.arr4, Me.arr6, Me.savedirstatuslabel, Me.linkstatuslabel})
+        Me.StatusStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripDropDownButton1, Me.lbl_active_downloads_number, Me.tsl_status, Me.arr1, Me.arr4, Me.arr6, Me.savedirstatuslabel, Me.linkstatuslabel})
         ' 444 is 466 (client height) minus 22 (strip height), so the strip sits flush with the
         ' bottom edge.
         Me.StatusStrip.Location = New System.Drawing.Point(0, 444)
@@ -125,11 +125,11 @@ Partial Class main
         Me.arr5.Name = "arr5"
         Me.arr5.Size = New System.Drawing.Size(135, 6)
         '
-        'qd
+        'lbl_active_downloads_number
         '
-        Me.qd.Name = "qd"
-        Me.qd.Size = New System.Drawing.Size(10, 17)
-        Me.qd.Text = ",,"
+        Me.lbl_active_downloads_number.Name = "lbl_active_downloads_number"
+        Me.lbl_active_downloads_number.Size = New System.Drawing.Size(10, 17)
+        Me.lbl_active_downloads_number.Text = ",,"
         '
         'tsl_status
         '
@@ -757,7 +757,7 @@ Partial Class main
         'Handlers
         '
         AddHandler Me.btn_newdownload.Click, AddressOf Me.AD_ManualUrl_ToolStripItem_Click
-        AddHandler Me.btn_pause.Click, AddressOf Me.qx
+        AddHandler Me.btn_pause.Click, AddressOf Me.pauseAll
         AddHandler Me.btn_resume.Click, AddressOf Me.SpyClipboard
         AddHandler Me.btn_remove.Click, AddressOf Me.deleteDownloadAndFile
         AddHandler Me.btn_info.Click, AddressOf Me.Editinfo
@@ -782,7 +782,7 @@ Partial Class main
         AddHandler Me.Button3.Click, AddressOf Me.srchDownloadsLnk
         AddHandler Me.saveto.Click, AddressOf Me.changeSaveLocation
         AddHandler Me.label_resolution.Click, AddressOf Me.infolocation
-        AddHandler Me.VideoDownloader_MenuItem.Click, AddressOf Me.qy
+        AddHandler Me.VideoDownloader_MenuItem.Click, AddressOf Me.showVideoDownloader
         AddHandler Me.ClipboardMonitor_MenuItem.Click, AddressOf Me.SetClipboardMonitor
         AddHandler Me.ClipperControl_MenuItem.Click, AddressOf Me.ClipperControlButton
         AddHandler Me.savedirstatuslabel.Click, AddressOf Me.srhdwldsFLD
@@ -790,7 +790,7 @@ Partial Class main
         AddHandler Me.add.Click, AddressOf Me.AddFromClipBoard_ToolStripItem_Click
         AddHandler Me.remove.Click, AddressOf Me.deleteFromDownloadList
         AddHandler Me.arr7.Click, AddressOf Me.SpyClipboard
-        AddHandler Me.arr9.Click, AddressOf Me.qx
+        AddHandler Me.arr9.Click, AddressOf Me.pauseAll
         AddHandler Me.pro.Click, AddressOf Me.Editinfo
         AddHandler Me.DismissAllToolStripMenuItem.Click, AddressOf Me.DismissFailedDownloads
         AddHandler Me.ClearItemsListBox.Click, AddressOf Me.clearcurrentLink
@@ -803,8 +803,8 @@ Partial Class main
         AddHandler Me.listview1.Resize, AddressOf Me.ResetKrkWebfrm
         AddHandler Me.listview1.MouseUp, AddressOf Me.ReloadKrkWebFrm
         AddHandler Me.Resize, AddressOf Me.resetOnBrowserChange
-        AddHandler Me.Timer1.Tick, AddressOf Me.qv
-        AddHandler Me.brokentimer.Tick, AddressOf Me.qw
+        AddHandler Me.Timer1.Tick, AddressOf Me.checkDownloads
+        AddHandler Me.brokentimer.Tick, AddressOf Me.watchClipboard
         ' ResumeLayout(False) ends the suspension without a layout pass. The PerformLayout call
         ' after each container then lays it out once, with all its children already in place.
         Me.StatusStrip.ResumeLayout(False)

@@ -8,8 +8,8 @@ Partial Public Class main
     Implements Interfaces.IHost
 
     '// Simultaneous download
-    Private qc As Boolean
-    Private qe As Boolean '// checkFinished
+    Private addingToQueue As Boolean
+    Private checkingDownloads As Boolean '// checkFinished
 
 
     ''' <summary>
@@ -92,13 +92,13 @@ Partial Public Class main
         ' marker was found; otherwise downloadURLSource(psUrl) is used.
         If pos > 0 Then
             ret = sendHttprequestYoutube(psUrl, mLinkInsideFrame)
-            returnLink = qt(mLinkInsideFrame)
+            returnLink = extractVideoLink(mLinkInsideFrame)
             intitle = getStringBetween(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
             intitle = jt(intitle, "\200\200\200\201\200", String.Empty)
             intitle = jt(intitle, "\200\200\200a\201\200\200", String.Empty)
             intitle = Trim(intitle)
         Else
-            returnLink = qt(mLinkInsideFrame)
+            returnLink = extractVideoLink(mLinkInsideFrame)
             mLinkInsideFrame = downloadURLSource(psUrl)
             intitle = getStringBetween(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
             intitle = jt(intitle, "\200\200\200\201\200", String.Empty)
@@ -131,7 +131,7 @@ Partial Public Class main
         Return False
     End Function
 
-    Private Function qt(ByRef e As String) As String
+    Private Function extractVideoLink(ByRef e As String) As String
         Dim mL, mLink, outputlink As String
         Dim linkarray() As String
         Dim mText As String
@@ -183,7 +183,7 @@ Partial Public Class main
             If Me.InvokeRequired Then
 
                 ' Invoke runs this same method on the UI thread and waits for it. Both the inner
-                ' and the outer call clear qc in Finally.
+                ' and the outer call clear addingToQueue in Finally.
                 Dim dlg As New SUBDL1(AddressOf queueDownload)
                 Me.Invoke(dlg, New Object() {psLink, psVideoSource, psTitle, poDownload})
 
@@ -217,17 +217,18 @@ Partial Public Class main
             End If
         Catch ex As Exception
         Finally
-            ' qc is cleared here even when adding the row throws, which releases the passes in qv.
-            qc = False
+            ' addingToQueue is cleared here even when adding the row throws, which releases the
+            ' passes in checkDownloads.
+            addingToQueue = False
         End Try
     End Sub
 
-    Private Sub qt(ByVal psUserId As String, ByVal psVideoUrl As String, ByVal psTitle As String)
+    Private Sub reportDownload(ByVal psUserId As String, ByVal psVideoUrl As String, ByVal psTitle As String)
         Dim mstatus As String
 
         mstatus = readConfig.readValue(r.kq(84119048), r.kq(84119094), String.Empty)
-        ' The report is sent only when the status read back is exactly "releaseserver", and downloadURLSource's
-        ' result is discarded.
+        ' The report is sent only when the status read back is exactly "releaseserver", and
+        ' downloadURLSource's result is discarded.
         If mstatus = "releaseserver" Then
 
             downloadURLSource(r.kq(84118995) & psVideoUrl & "&userID=" & psUserId)
@@ -242,7 +243,8 @@ Partial Public Class main
 
         For n = 0 To TotalDownloads.Length - 1
             If TotalDownloads(n) IsNot Nothing Then
-                ' Only an entry with the same id and isRemoved False counts; empty slots are skipped.
+                ' Only an entry with the same id and isRemoved False counts; empty slots are
+                ' skipped.
                 If TotalDownloads(n).pageURL = psVideoId And Not TotalDownloads(n).isRemoved Then
                     isURLinDownloadList = True
                     Exit For
@@ -273,7 +275,7 @@ Partial Public Class main
                 ListView1.Items(n).SubItems(3).Text = psInfo
 
                 ' Bar slot n + 1 belongs to list row n. Slot 0 is never paired with a row, which
-                ' is why rc leaves pButtonProgress with one empty slot.
+                ' is why clearDownloads leaves pButtonProgress with one empty slot.
                 If mIndex <= pButtonProgress.Length Then
                     If pButtonProgress(n + 1) IsNot Nothing Then
 
@@ -287,14 +289,14 @@ Partial Public Class main
         Next
     End Sub
 
-    Private Sub qt(ByVal piIndex As Integer)
+    Private Sub removeProgressBar(ByVal piIndex As Integer)
         Dim n As Integer
         Dim mindex As Integer
         Try
             ' Bars are not moved when a row goes away. From the removed row's slot onward each bar
-            ' copies the color and value of the next one, then the last bar is disposed and pButtonProgress
-            ' shrinks by one. Example: slots 0..3 serve rows 0..2; removing row 1 copies slot 3
-            ' into slot 2 and drops slot 3.
+            ' copies the color and value of the next one, then the last bar is disposed and
+            ' pButtonProgress shrinks by one. Example: slots 0..3 serve rows 0..2; removing row 1
+            ' copies slot 3 into slot 2 and drops slot 3.
             For n = piIndex + 1 To (pButtonProgress.Length - 2)
 
                 If pButtonProgress(n) IsNot Nothing Then
@@ -315,7 +317,7 @@ Partial Public Class main
         End Try
     End Sub
 
-    Private Sub qv(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub checkDownloads(ByVal sender As Object, ByVal e As EventArgs)
 
         Dim n As Integer
         Try
@@ -328,23 +330,23 @@ Partial Public Class main
 
             Application.DoEvents()
 
-            If qe Then
+            If checkingDownloads Then
                 Exit Sub
             End If
 
-            ' rd raises qc while it grows TotalDownloads and adds the row, so no pass runs over an entry that
-            ' is only half added.
-            If qc Then
+            ' downloadPendingLinks raises addingToQueue while it grows TotalDownloads and adds the
+            ' row, so no pass runs over an entry that is only half added.
+            If addingToQueue Then
                 Exit Sub
             End If
-            qe = True
-            qd.Text = ListView1.Items.Count.ToString + " of " + gl
+            checkingDownloads = True
+            lbl_active_downloads_number.Text = ListView1.Items.Count.ToString + " of " + maxDownloadsText
             ''Check which downloads have been completed
 1:
 
-            If qc Then Exit Sub
+            If addingToQueue Then Exit Sub
             For n = 0 To TotalDownloads.Length - 1
-                If qc Then Exit Sub
+                If addingToQueue Then Exit Sub
                 If TotalDownloads(n) IsNot Nothing Then
                     If TotalDownloads(n).isRemoved And TotalDownloads(n).rowRemoved = False Then
                         Dim m2 As Integer
@@ -354,21 +356,21 @@ Partial Public Class main
                                 ListView1.Items(m2).Remove()
                                 TotalDownloads(n).rowRemoved = True
 
-                                qt(m2) ''Remove the progress bar for this item
+                                removeProgressBar(m2) ''Remove the progress bar for this item
                                 ' Removing a row shifts every later row index and bar slot, so the
-                                ' scan starts again from the first entry. rowRemoved is set first, so the
-                                ' same entry cannot match again and the restarts end.
+                                ' scan starts again from the first entry. rowRemoved is set first,
+                                ' so the same entry cannot match again and the restarts end.
                                 GoTo 1
                             End If
                         Next
                     End If
                 End If
             Next
-            If qc Then Exit Sub
+            If addingToQueue Then Exit Sub
             ''As we are downloading files in a simultaneous way we check for the file limit
             mcounter = 0
             For n = 0 To TotalDownloads.Length - 1
-                If qc Then Exit Sub
+                If addingToQueue Then Exit Sub
                 If TotalDownloads(n) IsNot Nothing Then
                     If TotalDownloads(n).downloadStatus = 1 Then
                         mcounter = mcounter + 1
@@ -376,24 +378,24 @@ Partial Public Class main
                 End If
             Next
             ''We check the number of files in waiting state with this code
-            If qc Then Exit Sub
+            If addingToQueue Then Exit Sub
 
             mindex = 0
             For n = 0 To TotalDownloads.Length - 1
-                If qc Then Exit Sub
+                If addingToQueue Then Exit Sub
                 If TotalDownloads(n) IsNot Nothing Then
                     If TotalDownloads(n).StatusVariable = 1 And TotalDownloads(n).hasFailed = False Then
                         mindex = mindex + 1
                     End If
                 End If
             Next
-            If qc Then Exit Sub
+            If addingToQueue Then Exit Sub
             ''If the number of files in waiting state is lower we set as waiting state the first starting state file
             If mindex < simultaneousDownload Then
                 ' Only the first entry in state 0 is advanced each pass, even when several slots
                 ' are free.
                 For n = 0 To TotalDownloads.Length - 1
-                    If qc Then Exit Sub
+                    If addingToQueue Then Exit Sub
                     If TotalDownloads(n) IsNot Nothing Then
                         If TotalDownloads(n).StatusVariable = 0 And TotalDownloads(n).hasFailed = False Then
                             TotalDownloads(n).checkLink()
@@ -403,10 +405,10 @@ Partial Public Class main
                 Next
             End If
 
-            If qc Then Exit Sub
+            If addingToQueue Then Exit Sub
 
             For n = 0 To TotalDownloads.Length - 1
-                If qc Then Exit Sub
+                If addingToQueue Then Exit Sub
                 If TotalDownloads(n) IsNot Nothing Then
                     If TotalDownloads(n).isCanceled Then
                         Continue For
@@ -420,7 +422,7 @@ Partial Public Class main
                         mfilesize = 0
                         m2 = 0
                         For m2 = 0 To ListView1.Items.Count - 1
-                            If qc Then Exit Sub
+                            If addingToQueue Then Exit Sub
                             If TotalDownloads(n).ItemID = ListView1.Items(m2).Tag Then
 
                                 If TotalDownloads(n).StatusVariable = 2 Then
@@ -466,15 +468,16 @@ Partial Public Class main
                                     End If
 
                                     ' At most one entry starts per pass. The Return ends the pass
-                                    ' right after startTransfer, and Finally still clears qe.
+                                    ' right after startTransfer, and Finally still clears
+                                    ' checkingDownloads.
                                     If mcounter < simultaneousDownload AndAlso (TotalDownloads(n).downloadStatus = 0 And Not My.Forms.ManualURL.Visible) Then
                                         TotalDownloads(n).downloadStatus = 1
                                         TotalDownloads(n).startTransfer()
                                         Return
                                     End If
-                                    ' finalPath is a name that no file of its folder and no other entry
-                                    ' still to be moved takes (videoCls), so File.Move finds its
-                                    ' destination free.
+                                    ' finalPath is a name that no file of its folder and no other
+                                    ' entry still to be moved takes (videoCls), so File.Move finds
+                                    ' its destination free.
                                     If TotalDownloads(n).mustMove Then
                                         File.Move(TotalDownloads(n).savePath, TotalDownloads(n).finalPath)
                                         TotalDownloads(n).savePath = TotalDownloads(n).finalPath
@@ -496,11 +499,11 @@ Partial Public Class main
         Catch ex As Exception
 
         Finally
-            qe = False
+            checkingDownloads = False
         End Try
     End Sub
 
-    Private Function qt(ByVal plTotal As Long, ByVal plRead As Long) As String
+    Private Function percentText(ByVal plTotal As Long, ByVal plRead As Long) As String
         Dim mPercentage As String
         ' A zero or negative total or read gives "NaN", which also keeps the division off zero.
         ' Example: 500 of 2,000 gives 25 and 1 of 3 gives 33.33, each followed by the suffix.
@@ -518,7 +521,7 @@ Partial Public Class main
         Return mPercentage
     End Function
 
-    Private Function yt(ByVal plTotal As Long, ByVal plRead As Long) As Long
+    Private Function percentValue(ByVal plTotal As Long, ByVal plRead As Long) As Long
         Dim mPercentage As Long
         If plTotal <= 0 Or plRead <= 0 Then
             mPercentage = 0
@@ -536,14 +539,14 @@ Partial Public Class main
         Return mPercentage
     End Function
 
-    Private Function qt(ByVal plBytes As Long) As String
+    Private Function bytesText(ByVal plBytes As Long) As String
         Dim mfilesize As String
 
         mfilesize = plBytes.ToString & r.kq(84118948)
 
         Return mfilesize
     End Function
-    Private Function qu(ByVal plBytes As Long) As String
+    Private Function megabytesText(ByVal plBytes As Long) As String
         Dim mFilesizeMb As String
 
         Dim mFilesize As Double
@@ -558,7 +561,7 @@ Partial Public Class main
         Return mFilesizeMb
     End Function
 
-    Private Sub qw(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub watchClipboard(ByVal sender As Object, ByVal e As EventArgs)
         ' Clipboard errors, such as another process holding the clipboard, jump to ExitHandler
         ' with no message.
         On Error GoTo ExitHandler
@@ -583,7 +586,7 @@ Partial Public Class main
 ExitHandler:
     End Sub
 
-    Private Sub rc()
+    Private Sub clearDownloads()
         On Error Resume Next
         Dim n As Integer
         For n = 0 To pButtonProgress.Length - 1
@@ -593,7 +596,7 @@ ExitHandler:
             End If
         Next
         ' Each array is left with one empty slot. This matches the slot-0 offset for bars and the
-        ' spare last slot rd fills in TotalDownloads.
+        ' spare last slot downloadPendingLinks fills in TotalDownloads.
         ReDim pButtonProgress(0)
 
         For n = 0 To TotalDownloads.Length - 1
@@ -607,12 +610,12 @@ ExitHandler:
 
     End Sub
 
-    Private Sub qx(ByVal sender As Object, ByVal e As EventArgs)
-        rc()
+    Private Sub pauseAll(ByVal sender As Object, ByVal e As EventArgs)
+        clearDownloads()
 
     End Sub
 
-    Friend Sub rd()
+    Friend Sub downloadPendingLinks()
         Dim n As Integer
 
         Dim mFilename As String
@@ -625,8 +628,9 @@ ExitHandler:
             ManualDownload = RemoveRejectedUrls(ManualDownload)
             For n = 0 To ManualDownload.Length - 1
 
-                ' Without IS_REGISTERED, the 21st link (index 20) stops the loop with a message. Links before
-                ' it are already queued, and Finally still calls changeStateMultiple(True).
+                ' Without IS_REGISTERED, the 21st link (index 20) stops the loop with a message.
+                ' Links before it are already queued, and Finally still calls
+                ' changeStateMultiple(True).
                 If IS_REGISTERED = False Then
                     If n = 20 Then
 
@@ -670,10 +674,11 @@ ExitHandler:
                         If siteScript IsNot Nothing Then
                             siteScript.getDownloadLink(ManualDownload(n), mtitle, mvideosource)
 
-                            qc = True
-                            ' The new entry takes TotalDownloads's last slot and TotalDownloads then grows by one, so an
-                            ' empty slot stays at the end. Example: after rc, TotalDownloads has one empty
-                            ' slot 0; the entry goes there and TotalDownloads grows to two slots.
+                            addingToQueue = True
+                            ' The new entry takes TotalDownloads's last slot and TotalDownloads then
+                            ' grows by one, so an empty slot stays at the end. Example: after
+                            ' clearDownloads, TotalDownloads has one empty slot 0; the entry goes
+                            ' there and TotalDownloads grows to two slots.
                             myfilesize = TotalDownloads.Length - 1
                             getCurrentDownloads()
 
@@ -696,7 +701,7 @@ ExitHandler:
 
                             queueDownload(ManualDownload(n), mvideosource, mtitle, TotalDownloads(myfilesize))
 
-                            qc = False
+                            addingToQueue = False
                         End If
 
                     End If
@@ -713,13 +718,13 @@ ExitHandler:
         Catch ex As Exception
 
         Finally
-            qc = False
+            addingToQueue = False
             changeStateMultiple(True)
             btn_resume.Tag = Nothing
         End Try
     End Sub
 
-    Private Sub qy(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub showVideoDownloader(ByVal sender As Object, ByVal e As EventArgs)
         My.Forms.main.Show()
     End Sub
 

@@ -14,7 +14,7 @@ Partial Public Class main
     Private ReadOnly VERSION As String = Application.ProductVersion
 
     ''' <summary>The M of the "N of M" status label.</summary>
-    Private ReadOnly Property gl As String
+    Private ReadOnly Property maxDownloadsText As String
         Get
             Return simultaneousDownload.ToString
         End Get

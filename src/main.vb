@@ -73,7 +73,7 @@ Partial Public Class main
     Friend WithEvents ClipboardMonitor_MenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClipperControl_MenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents arr5 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents qd As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lbl_active_downloads_number As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents tsl_status As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents arr1 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents arr4 As System.Windows.Forms.ToolStripStatusLabel

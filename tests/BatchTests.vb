@@ -15,7 +15,8 @@ Public Class BatchTests
         Assert.True(WaitUntil(Function() File.Exists(SaveFolder & "List one" & cextension) AndAlso File.Exists(SaveFolder & "List two" & cextension), 30))
         Assert.Equal(2, form.ListView1.Items.Count)
         Assert.Equal(2501, New FileInfo(SaveFolder & "List two" & cextension).Length)
-        ' Resume: the list as a dialog starts a batch; after it ends, and after Cancel, Resume opens the list again.
+        ' Resume: the list as a dialog starts a batch; after it ends, and after Cancel, Resume opens
+        ' the list again.
         Dim answer As String = "http://list.example.test/three.html" & kq(84121470)
         Dim shown As Integer = 0
         Dim reply As New Timer With {.Interval = 200}
@@ -42,7 +43,7 @@ Public Class BatchTests
     Public Sub UnregisteredBatchStopsAtThe21stLink()
         Dim form As main = OpenMain()
         ManualDownload = Enumerable.Range(1, 25).Select(Function(n) "http://none.example.test/p" & n & ".html").ToArray()
-        Dim shown As List(Of Form) = Dismissing(Sub() form.rd())
+        Dim shown As List(Of Form) = Dismissing(Sub() form.downloadPendingLinks())
         Assert.Equal(1, shown.Count)
         Assert.True(WaitUntil(Function() DirectCast(Member(form, "urlFinders"), String()).Length = 21, 20))
         WaitUntil(Function() False, 1)
