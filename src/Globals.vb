@@ -118,16 +118,16 @@ Public Module Globals
     Public Const lblPriorError As String = "Failed"
     Public Const ffmpegDownloaderSVR As String = "Downloads are saved in the folder shown in the Save to box."
     Public Const hc As String = "The unregistered version downloads at most 20 links of a list."
-    Public Const gn As String = "Completed"
-    Public Const go As String = "Downloading"
-    Public Const gq As String = "Waiting"
-    Public Const gr As String = "Download failed"
+    Public Const lblCompleted As String = "Completed"
+    Public Const lblDownloading As String = "Downloading"
+    Public Const lblWaiting As String = "Waiting"
+    Public Const lblDownloadFailed As String = "Download failed"
 
     ' Values shared by the windows
     Public IS_REGISTERED As Boolean
     Public ManualDownload() As String
     Public ManualMultiDLinks As Boolean
-    Public fileContainerNumber As main
+    Public mainWindow As main
     Public simultaneousDownload As Integer = 2
     Public timeWait As Integer
     Public lastFormat As String = String.Empty

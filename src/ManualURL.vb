@@ -22,7 +22,7 @@ Public Class ManualURL
         ManualDownload = Split(Me.TextBox1.Text, kq(84121470))
         ' Shown as a dialog (Resume), the caller starts the batch itself.
         If Not Me.Modal Then
-            M = fileContainerNumber
+            M = mainWindow
             t = New System.Threading.Thread(AddressOf M.downloadPendingLinks)
             t.Start()
         End If

@@ -608,7 +608,7 @@ Partial Public Class main
                     End If
                 End If
             Next
-            adaptStatus(id, 3, xVideoType(downloadType), lblDetectingSize, 100, divxProgressColor, String.Empty)
+            adaptStatus(id, 3, downloadTypeText(downloadType), lblDetectingSize, 100, divxProgressColor, String.Empty)
 
         Else
             For find = 0 To TotalDownloads.Length - 1
@@ -626,7 +626,7 @@ Partial Public Class main
             If FILDT.Exists AndAlso FILDT.Length < 1024 Then
                 IO.File.Delete(TotalDownloads(find).savePath)
             End If
-            adaptStatus(id, 4, xVideoType(downloadType), lblPriorError, TotalDownloads(find).downloadProgress, inProgressColor, String.Empty)
+            adaptStatus(id, 4, downloadTypeText(downloadType), lblPriorError, TotalDownloads(find).downloadProgress, inProgressColor, String.Empty)
         End If
     End Sub
 

@@ -184,7 +184,7 @@ Partial Public Class main
 
                 ' Invoke runs this same method on the UI thread and waits for it. Both the inner
                 ' and the outer call clear addingToQueue in Finally.
-                Dim dlg As New SUBDL1(AddressOf queueDownload)
+                Dim dlg As New queueDownloadDelegate(AddressOf queueDownload)
                 Me.Invoke(dlg, New Object() {psLink, psVideoSource, psTitle, poDownload})
 
             Else
@@ -256,7 +256,7 @@ Partial Public Class main
     Private Sub adaptStatus(ByVal psVideoId As String, ByVal piStateImage As Integer, ByVal psState As String, ByVal psProgress As String, ByVal plProgressValue As Long, ByVal poColor As Color, ByVal psInfo As String)
         Dim n As Integer, mIndex As Integer
         If Me.InvokeRequired Then
-            Dim dlg As New UPDATEU(AddressOf adaptStatus)
+            Dim dlg As New adaptStatusDelegate(AddressOf adaptStatus)
             Me.Invoke(dlg, New Object() {psVideoId, piStateImage, psState, psProgress, plProgressValue, poColor, psInfo})
             Return
         End If
@@ -454,16 +454,16 @@ Partial Public Class main
                                             adaptStatus(TotalDownloads(n).ItemID, 4, r.kq(84118931), r.kq(84118916), 0, divxProgressColor, String.Empty)
                                             TotalDownloads(n).StatusVariable = 11
                                         Else
-                                            adaptStatus(TotalDownloads(n).ItemID, 2, gn, r.kq(84118916), 100, inProgressColor, String.Empty)
+                                            adaptStatus(TotalDownloads(n).ItemID, 2, lblCompleted, r.kq(84118916), 100, inProgressColor, String.Empty)
                                             TotalDownloads(n).StatusVariable = 10
                                         End If
 
                                     ElseIf TotalDownloads(n).downloadStatus = 1 Then
 
-                                        adaptStatus(TotalDownloads(n).ItemID, 1, go & " of " & TotalDownloads(n).sizeKB & r.kq(84118960), TotalDownloads(n).downloadProgress.ToString & r.kq(84118973), TotalDownloads(n).downloadProgress.ToString, inProgressColor, "info: do a right click on an item of link list to see available options")
+                                        adaptStatus(TotalDownloads(n).ItemID, 1, lblDownloading & " of " & TotalDownloads(n).sizeKB & r.kq(84118960), TotalDownloads(n).downloadProgress.ToString & r.kq(84118973), TotalDownloads(n).downloadProgress.ToString, inProgressColor, "info: do a right click on an item of link list to see available options")
 
                                     Else
-                                        adaptStatus(TotalDownloads(n).ItemID, 3, gq, String.Empty, 100, divxProgressColor, String.Empty)
+                                        adaptStatus(TotalDownloads(n).ItemID, 3, lblWaiting, String.Empty, 100, divxProgressColor, String.Empty)
 
                                     End If
 
@@ -484,7 +484,7 @@ Partial Public Class main
                                         TotalDownloads(n).mustMove = False
                                     End If
                                 ElseIf TotalDownloads(n).StatusVariable = 6 Then
-                                    TotalDownloads(n).failReason = gr
+                                    TotalDownloads(n).failReason = lblDownloadFailed
                                     TotalDownloads(n).hasFailed = True
                                     TotalDownloads(n).StatusVariable = 6
 

@@ -147,7 +147,7 @@ Partial Public Class main
         Return percent.ToString
     End Function
 
-    Private Function xVideoType(ByVal downloadType As Integer) As String
+    Private Function downloadTypeText(ByVal downloadType As Integer) As String
         Return If(downloadType = 0, "Ready", "Failed")
     End Function
 

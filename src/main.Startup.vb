@@ -35,7 +35,7 @@ Partial Public Class main
 
                 ' From a worker thread, the call is re-posted to the UI thread with the same
                 ' argument and waits there. Exit Sub keeps the worker copy away from the controls.
-                Dim d As New ALLDELEGATE(AddressOf changeStateMultiple)
+                Dim d As New changeStateDelegate(AddressOf changeStateMultiple)
                 Dim params(0) As Object
                 params(0) = value
 
@@ -71,7 +71,7 @@ Partial Public Class main
 
                 ' This uses the same marshalling as changeStateMultiple, with both UIDs passed in
                 ' order.
-                Dim d As New SUBDL(AddressOf changeUid)
+                Dim d As New changeUIDDelegate(AddressOf changeUid)
                 Dim params(1) As Object
                 params(0) = oldUID
                 params(1) = newUID
@@ -499,7 +499,7 @@ Partial Public Class main
             ReDim pButtonProgress(0)
             ReDim fileMP3Name(0)
 
-            fileContainerNumber = Me
+            mainWindow = Me
 
             loadFrames()
 

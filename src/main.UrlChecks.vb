@@ -8,17 +8,17 @@ Partial Public Class main
     Implements Interfaces.IHost
 
     Dim REJECT_URLS As List(Of String)
-    Dim MFDLnum As Integer
+    Dim rejectedURLsCount As Integer
 
-#Region "Flickr_Dislikes"
+#Region "Delegates"
 
-    Private Delegate Sub SUBDL(ByVal p0 As String, ByVal p1 As String)
+    Private Delegate Sub changeUIDDelegate(ByVal p0 As String, ByVal p1 As String)
 
-    Private Delegate Sub SUBDL1(ByVal p0 As String, ByVal p1 As String, ByVal p2 As String, ByRef p3 As videoCls)
+    Private Delegate Sub queueDownloadDelegate(ByVal p0 As String, ByVal p1 As String, ByVal p2 As String, ByRef p3 As videoCls)
 
-    Private Delegate Sub ALLDELEGATE(ByVal p0 As Boolean)
+    Private Delegate Sub changeStateDelegate(ByVal p0 As Boolean)
 
-    Private Delegate Sub UPDATEU(ByVal p0 As String, ByVal p1 As Integer, ByVal p2 As String, ByVal p3 As String, ByVal p4 As Long, ByVal p5 As Color, ByVal p6 As String)
+    Private Delegate Sub adaptStatusDelegate(ByVal p0 As String, ByVal p1 As Integer, ByVal p2 As String, ByVal p3 As String, ByVal p4 As Long, ByVal p5 As Color, ByVal p6 As String)
 
 #End Region
 
@@ -264,9 +264,10 @@ Partial Public Class main
     End Function
 
     ''' <summary>
-    ''' Keeps the links that are not blocked, in their original order, and adds one to MFDLnum for
-    ''' each blocked link. For example, {a, blocked, b} returns {a, b} and raises MFDLnum by 1. An
-    ''' empty input, or one where every link is blocked, returns Nothing rather than an empty array.
+    ''' Keeps the links that are not blocked, in their original order, and adds one to
+    ''' rejectedURLsCount for each blocked link. For example, {a, blocked, b} returns {a, b} and
+    ''' raises rejectedURLsCount by 1. An empty input, or one where every link is blocked, returns
+    ''' Nothing rather than an empty array.
     ''' </summary>
     Private Function RemoveRejectedUrls(ByVal urls As String()) As Object
         Dim checkedCount As Integer = 0
@@ -276,8 +277,8 @@ Partial Public Class main
         For index As Integer = firstIndex To urls.Length - 1
             Dim url As String = urls(index)
             If CheckURLDownloadable(url) Then
-                ' MFDLnum is never reset here, so it keeps counting across calls.
-                MFDLnum += 1
+                ' rejectedURLsCount is never reset here, so it keeps counting across calls.
+                rejectedURLsCount += 1
             Else
                 If accepted Is Nothing Then
                     ReDim accepted(0)

@@ -25,7 +25,7 @@ Public Class DownloadTests
         Dim entry As videoCls = Download(form, "www.example.test/watch.html")
         Assert.True(WaitUntil(Function() entry.StatusVariable = 10, 30))
         Assert.Equal("Clip one", form.ListView1.Items(0).Text)
-        Assert.Equal(gn, form.ListView1.Items(0).SubItems(1).Text)
+        Assert.Equal(lblCompleted, form.ListView1.Items(0).SubItems(1).Text)
         Assert.Equal(clip, File.ReadAllBytes(entry.savePath))
         Assert.StartsWith(SaveFolder & "Clip one", entry.savePath)
         CloseMain(form)
