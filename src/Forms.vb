@@ -44,10 +44,10 @@ Public Class ClipReg
     End Sub
 
     Private Sub ClipReg_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        CheckBox1.Checked = My.Forms.main.brokentimer.Enabled
+        CheckBox1.Checked = My.Forms.main.clipboardTimer.Enabled
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBox1.CheckedChanged
-        My.Forms.main.brokentimer.Enabled = CheckBox1.Checked
+        My.Forms.main.clipboardTimer.Enabled = CheckBox1.Checked
     End Sub
 End Class

@@ -115,10 +115,10 @@ Partial Public Class main
     End Sub
 
     Public Sub retrieveFormat() Implements Interfaces.IHost.retrieveFormat
-        If res.Text = lblAuto Then
-            res.Text = eAutomatic
+        If LinkFormatCB.Text = lblAuto Then
+            LinkFormatCB.Text = eAutomatic
         End If
-        DownloadQuality = res.Text
+        DownloadQuality = LinkFormatCB.Text
 
         Dim strHeight As String
         Dim strChannels As String
@@ -182,15 +182,15 @@ Partial Public Class main
 
         ' These per-format settings are read after the preset and override it only where they are
         ' non-empty.
-        strVideoCodec = readConfig.readValue(res.Text & programSettings, keyVideoCodec, String.Empty)
-        strVideoBitrate = readConfig.readValue(res.Text & programSettings, keyVideoBitrate, String.Empty)
-        strAudioBitrate = readConfig.readValue(res.Text & programSettings, keyAudioBitrate, String.Empty)
-        strFrameRate = readConfig.readValue(res.Text & programSettings, keyFrameRate, String.Empty)
-        strWidth = readConfig.readValue(res.Text & programSettings, keyWidth, String.Empty)
-        strAudioCodec = readConfig.readValue(res.Text & programSettings, keyAudioCodec, String.Empty)
-        strSampleRate = readConfig.readValue(res.Text & programSettings, keySampleRate, String.Empty)
-        strChannels = readConfig.readValue(res.Text & programSettings, keyAudioChannels, String.Empty)
-        strHeight = readConfig.readValue(res.Text & programSettings, keyHeight, String.Empty)
+        strVideoCodec = readConfig.readValue(LinkFormatCB.Text & programSettings, keyVideoCodec, String.Empty)
+        strVideoBitrate = readConfig.readValue(LinkFormatCB.Text & programSettings, keyVideoBitrate, String.Empty)
+        strAudioBitrate = readConfig.readValue(LinkFormatCB.Text & programSettings, keyAudioBitrate, String.Empty)
+        strFrameRate = readConfig.readValue(LinkFormatCB.Text & programSettings, keyFrameRate, String.Empty)
+        strWidth = readConfig.readValue(LinkFormatCB.Text & programSettings, keyWidth, String.Empty)
+        strAudioCodec = readConfig.readValue(LinkFormatCB.Text & programSettings, keyAudioCodec, String.Empty)
+        strSampleRate = readConfig.readValue(LinkFormatCB.Text & programSettings, keySampleRate, String.Empty)
+        strChannels = readConfig.readValue(LinkFormatCB.Text & programSettings, keyAudioChannels, String.Empty)
+        strHeight = readConfig.readValue(LinkFormatCB.Text & programSettings, keyHeight, String.Empty)
 
         If strVideoCodec <> String.Empty Then
             videoCodec = strVideoCodec
@@ -229,7 +229,7 @@ Partial Public Class main
         If strHeight <> String.Empty Then
             videoHeight = CLng(Val(strHeight))
         End If
-        readConfig.writeValue(programSettings, cmbFormat, res.Text)
+        readConfig.writeValue(programSettings, cmbFormat, LinkFormatCB.Text)
     End Sub
 
     Private Sub Editinfo(ByVal sender As Object, ByVal e As EventArgs)
@@ -486,23 +486,23 @@ Partial Public Class main
     Private Sub LinkFormatChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Without IS_REGISTERED, 1080p is refused and the box falls back to automatic.
-        If Not IS_REGISTERED And res.Text.ToUpper = e1080P Then
-            res.Text = eAutomatic
+        If Not IS_REGISTERED And LinkFormatCB.Text.ToUpper = e1080P Then
+            LinkFormatCB.Text = eAutomatic
             Purchase.Show()
             Exit Sub
         End If
 
         ' Auto stores the label text as DownloadQuality and skips retrieveFormat. Every other
         ' choice loads its values, and retrieveFormat saves the format itself.
-        If res.Text = lblAuto Then
-            DownloadQuality = res.Text
+        If LinkFormatCB.Text = lblAuto Then
+            DownloadQuality = LinkFormatCB.Text
             btn_download.Enabled = False
         Else
             btn_download.Enabled = True
             retrieveFormat()
         End If
 
-        If res.Text = lblMulti Then
+        If LinkFormatCB.Text = lblMulti Then
             ManualMultiDLinks = True
         Else
             ManualMultiDLinks = False
@@ -753,11 +753,11 @@ Partial Public Class main
         If ListView1.SelectedItems.Count > 1 Then
             DismissAllToolStripMenuItem.Visible = False
             ClearItemsListBox.Visible = False
-            CopyItemURLToClipboard.Visible = False
+            PendingLinksToolStripMenuItem.Visible = False
         Else
             DismissAllToolStripMenuItem.Visible = True
             ClearItemsListBox.Visible = True
-            CopyItemURLToClipboard.Visible = True
+            PendingLinksToolStripMenuItem.Visible = True
         End If
 
     End Sub

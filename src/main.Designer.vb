@@ -17,48 +17,46 @@ Partial Class main
         Me.StatusStrip = New System.Windows.Forms.StatusStrip
         Me.ToolStripDropDownButton1 = New System.Windows.Forms.ToolStripDropDownButton
         Me.VideoDownloader_MenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.arr5 = New System.Windows.Forms.ToolStripSeparator
+        Me.themesSeparator = New System.Windows.Forms.ToolStripSeparator
         Me.lbl_active_downloads_number = New System.Windows.Forms.ToolStripStatusLabel
         Me.tsl_status = New System.Windows.Forms.ToolStripStatusLabel
-        Me.arr1 = New System.Windows.Forms.ToolStripStatusLabel
-        Me.arr4 = New System.Windows.Forms.ToolStripStatusLabel
-        Me.arr6 = New System.Windows.Forms.ToolStripStatusLabel
+        Me.separatorLabel1 = New System.Windows.Forms.ToolStripStatusLabel
+        Me.sizeLabel = New System.Windows.Forms.ToolStripStatusLabel
+        Me.separatorLabel2 = New System.Windows.Forms.ToolStripStatusLabel
         Me.savedirstatuslabel = New System.Windows.Forms.ToolStripStatusLabel
         Me.linkstatuslabel = New System.Windows.Forms.ToolStripStatusLabel
         Me.Label1 = New System.Windows.Forms.Label
-        ' Passing ns registers the component in the container, so disposing the container also
-        ' disposes the menu, image lists, timers and tooltip.
+        ' Passing components registers the component in the container, so disposing the container
+        ' also disposes the menu, image lists, timers and tooltip.
         Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.add = New System.Windows.Forms.ToolStripMenuItem
         Me.remove = New System.Windows.Forms.ToolStripMenuItem
-        ' Despite their names, removeall, ToolStripButton3 and ToolStripButton6 are separators.
-        ' They cannot take clicks or text.
-        Me.removeall = New System.Windows.Forms.ToolStripSeparator
-        Me.arr7 = New System.Windows.Forms.ToolStripMenuItem
-        Me.arr8 = New System.Windows.Forms.ToolStripSeparator
-        Me.arr9 = New System.Windows.Forms.ToolStripMenuItem
-        Me.arr10 = New System.Windows.Forms.ToolStripSeparator
-        Me.pro = New System.Windows.Forms.ToolStripMenuItem
+        Me.ContextSeparator1 = New System.Windows.Forms.ToolStripSeparator
+        Me.resumeMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ContextSeparator2 = New System.Windows.Forms.ToolStripSeparator
+        Me.pauseMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ContextSeparator3 = New System.Windows.Forms.ToolStripSeparator
+        Me.propertiesMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.DismissAllToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ClearItemsListBox = New System.Windows.Forms.ToolStripMenuItem
-        Me.CopyItemURLToClipboard = New System.Windows.Forms.ToolStripMenuItem
+        Me.PendingLinksToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ClipboardMonitor_MenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ClipperControl_MenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.btn_newdownload = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton3 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator
         Me.btn_pause = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
         Me.btn_resume = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton6 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator
         Me.btn_remove = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator
         Me.btn_info = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
         Me.btn_settings = New System.Windows.Forms.ToolStripButton
-        Me.brokentimer = New System.Windows.Forms.Timer(Me.components)
+        Me.clipboardTimer = New System.Windows.Forms.Timer(Me.components)
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.urltextbox = New System.Windows.Forms.TextBox
@@ -72,15 +70,15 @@ Partial Class main
         Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader3 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader
-        Me.vp = New System.Windows.Forms.TableLayoutPanel
+        Me.formatPanel = New System.Windows.Forms.TableLayoutPanel
         Me.urllabel = New System.Windows.Forms.Label
-        Me.res = New System.Windows.Forms.ComboBox
+        Me.LinkFormatCB = New System.Windows.Forms.ComboBox
         Me.btn_download = New System.Windows.Forms.Button
         Me.tlsp_savetype = New System.Windows.Forms.TableLayoutPanel
         Me.Label2 = New System.Windows.Forms.Label
         Me.savetext = New System.Windows.Forms.TextBox
         Me.saveto = New System.Windows.Forms.Button
-        Me.label_resolution = New System.Windows.Forms.Button
+        Me.infoButton = New System.Windows.Forms.Button
         Me.ImageList3 = New System.Windows.Forms.ImageList(Me.components)
         ' Layout is suspended on every container before its properties and children change, so it
         ' is not recomputed after each assignment. The matching ResumeLayout/PerformLayout calls
@@ -90,13 +88,13 @@ Partial Class main
         Me.ToolStrip1.SuspendLayout()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.videopanel.SuspendLayout()
-        Me.vp.SuspendLayout()
+        Me.formatPanel.SuspendLayout()
         Me.tlsp_savetype.SuspendLayout()
         Me.SuspendLayout()
         '
         'StatusStrip
         '
-        Me.StatusStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripDropDownButton1, Me.lbl_active_downloads_number, Me.tsl_status, Me.arr1, Me.arr4, Me.arr6, Me.savedirstatuslabel, Me.linkstatuslabel})
+        Me.StatusStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripDropDownButton1, Me.lbl_active_downloads_number, Me.tsl_status, Me.separatorLabel1, Me.sizeLabel, Me.separatorLabel2, Me.savedirstatuslabel, Me.linkstatuslabel})
         ' 444 is 466 (client height) minus 22 (strip height), so the strip sits flush with the
         ' bottom edge.
         Me.StatusStrip.Location = New System.Drawing.Point(0, 444)
@@ -107,7 +105,7 @@ Partial Class main
         '
         'ToolStripDropDownButton1
         '
-        Me.ToolStripDropDownButton1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VideoDownloader_MenuItem, Me.ClipboardMonitor_MenuItem, Me.ClipperControl_MenuItem, Me.arr5})
+        Me.ToolStripDropDownButton1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VideoDownloader_MenuItem, Me.ClipboardMonitor_MenuItem, Me.ClipperControl_MenuItem, Me.themesSeparator})
         Me.ToolStripDropDownButton1.Image = CType(resources.GetObject("ToolStripDropDownButton1.Image"), System.Drawing.Image)
         Me.ToolStripDropDownButton1.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ToolStripDropDownButton1.Name = "ToolStripDropDownButton1"
@@ -120,10 +118,10 @@ Partial Class main
         Me.VideoDownloader_MenuItem.Size = New System.Drawing.Size(138, 22)
         Me.VideoDownloader_MenuItem.Text = "Video Downloader"
         '
-        'arr5
+        'themesSeparator
         '
-        Me.arr5.Name = "arr5"
-        Me.arr5.Size = New System.Drawing.Size(135, 6)
+        Me.themesSeparator.Name = "themesSeparator"
+        Me.themesSeparator.Size = New System.Drawing.Size(135, 6)
         '
         'lbl_active_downloads_number
         '
@@ -137,23 +135,23 @@ Partial Class main
         Me.tsl_status.Size = New System.Drawing.Size(196, 17)
         Me.tsl_status.Text = "ToolStripStatusLabel1"
         '
-        'arr1
+        'separatorLabel1
         '
-        Me.arr1.Name = "arr1"
-        Me.arr1.Size = New System.Drawing.Size(10, 17)
-        Me.arr1.Text = ",,"
+        Me.separatorLabel1.Name = "separatorLabel1"
+        Me.separatorLabel1.Size = New System.Drawing.Size(10, 17)
+        Me.separatorLabel1.Text = ",,"
         '
-        'arr4
+        'sizeLabel
         '
-        Me.arr4.Name = "arr4"
-        Me.arr4.Size = New System.Drawing.Size(37, 17)
-        Me.arr4.Text = "Size :"
+        Me.sizeLabel.Name = "sizeLabel"
+        Me.sizeLabel.Size = New System.Drawing.Size(37, 17)
+        Me.sizeLabel.Text = "Size :"
         '
-        'arr6
+        'separatorLabel2
         '
-        Me.arr6.Name = "arr6"
-        Me.arr6.Size = New System.Drawing.Size(10, 17)
-        Me.arr6.Text = ",,"
+        Me.separatorLabel2.Name = "separatorLabel2"
+        Me.separatorLabel2.Size = New System.Drawing.Size(10, 17)
+        Me.separatorLabel2.Text = ",,"
         '
         'savedirstatuslabel
         '
@@ -182,7 +180,7 @@ Partial Class main
         '
         'ContextMenuStrip2
         '
-        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.add, Me.remove, Me.removeall, Me.arr7, Me.arr8, Me.arr9, Me.arr10, Me.pro, Me.DismissAllToolStripMenuItem, Me.ClearItemsListBox, Me.CopyItemURLToClipboard})
+        Me.ContextMenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.add, Me.remove, Me.ContextSeparator1, Me.resumeMenuItem, Me.ContextSeparator2, Me.pauseMenuItem, Me.ContextSeparator3, Me.propertiesMenuItem, Me.DismissAllToolStripMenuItem, Me.ClearItemsListBox, Me.PendingLinksToolStripMenuItem})
         Me.ContextMenuStrip2.Name = "ContextMenuStrip2"
         Me.ContextMenuStrip2.Size = New System.Drawing.Size(236, 132)
         '
@@ -200,39 +198,39 @@ Partial Class main
         Me.remove.Size = New System.Drawing.Size(235, 22)
         Me.remove.Text = "Remove Download"
         '
-        'removeall
+        'ContextSeparator1
         '
-        Me.removeall.Name = "removeall"
-        Me.removeall.Size = New System.Drawing.Size(232, 6)
+        Me.ContextSeparator1.Name = "ContextSeparator1"
+        Me.ContextSeparator1.Size = New System.Drawing.Size(232, 6)
         '
-        'arr7
+        'resumeMenuItem
         '
-        Me.arr7.Name = "arr7"
-        Me.arr7.Size = New System.Drawing.Size(235, 22)
-        Me.arr7.Text = "Resume"
+        Me.resumeMenuItem.Name = "resumeMenuItem"
+        Me.resumeMenuItem.Size = New System.Drawing.Size(235, 22)
+        Me.resumeMenuItem.Text = "Resume"
         '
-        'arr8
+        'ContextSeparator2
         '
-        Me.arr8.Name = "arr8"
-        Me.arr8.Size = New System.Drawing.Size(232, 6)
+        Me.ContextSeparator2.Name = "ContextSeparator2"
+        Me.ContextSeparator2.Size = New System.Drawing.Size(232, 6)
         '
-        'arr9
+        'pauseMenuItem
         '
-        Me.arr9.Name = "arr9"
-        Me.arr9.Size = New System.Drawing.Size(235, 22)
-        Me.arr9.Text = "Pause"
+        Me.pauseMenuItem.Name = "pauseMenuItem"
+        Me.pauseMenuItem.Size = New System.Drawing.Size(235, 22)
+        Me.pauseMenuItem.Text = "Pause"
         '
-        'arr10
+        'ContextSeparator3
         '
-        Me.arr10.Name = "arr10"
-        Me.arr10.Size = New System.Drawing.Size(232, 6)
+        Me.ContextSeparator3.Name = "ContextSeparator3"
+        Me.ContextSeparator3.Size = New System.Drawing.Size(232, 6)
         '
-        'pro
+        'propertiesMenuItem
         '
-        Me.pro.Image = CType(resources.GetObject("pro.Image"), System.Drawing.Image)
-        Me.pro.Name = "pro"
-        Me.pro.Size = New System.Drawing.Size(235, 22)
-        Me.pro.Text = "Properties"
+        Me.propertiesMenuItem.Image = CType(resources.GetObject("propertiesMenuItem.Image"), System.Drawing.Image)
+        Me.propertiesMenuItem.Name = "propertiesMenuItem"
+        Me.propertiesMenuItem.Size = New System.Drawing.Size(235, 22)
+        Me.propertiesMenuItem.Text = "Properties"
         '
         'DismissAllToolStripMenuItem
         '
@@ -244,10 +242,10 @@ Partial Class main
         Me.ClearItemsListBox.Name = "ClearItemsListBox"
         Me.ClearItemsListBox.Text = "Clear Link Box"
         '
-        'CopyItemURLToClipboard
+        'PendingLinksToolStripMenuItem
         '
-        Me.CopyItemURLToClipboard.Name = "CopyItemURLToClipboard"
-        Me.CopyItemURLToClipboard.Text = "Pending Links"
+        Me.PendingLinksToolStripMenuItem.Name = "PendingLinksToolStripMenuItem"
+        Me.PendingLinksToolStripMenuItem.Text = "Pending Links"
         '
         'ClipboardMonitor_MenuItem
         '
@@ -295,7 +293,7 @@ Partial Class main
         ' Button images are scaled to 32x32. The strip's 57 px height is the 51 px buttons plus
         ' the 3 px top padding and 3 px top margin.
         Me.ToolStrip1.ImageScalingSize = New System.Drawing.Size(32, 32)
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btn_newdownload, Me.ToolStripButton3, Me.btn_pause, Me.ToolStripSeparator2, Me.btn_resume, Me.ToolStripButton6, Me.btn_remove, Me.ToolStripSeparator8, Me.btn_info, Me.ToolStripSeparator3, Me.btn_settings})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btn_newdownload, Me.ToolStripSeparator6, Me.btn_pause, Me.ToolStripSeparator2, Me.btn_resume, Me.ToolStripSeparator7, Me.btn_remove, Me.ToolStripSeparator8, Me.btn_info, Me.ToolStripSeparator3, Me.btn_settings})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip1.Margin = New System.Windows.Forms.Padding(0, 3, 0, 0)
         Me.ToolStrip1.Name = "ToolStrip1"
@@ -317,10 +315,10 @@ Partial Class main
         Me.btn_newdownload.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.btn_newdownload.ToolTipText = "New href"
         '
-        'ToolStripButton3
+        'ToolStripSeparator6
         '
-        Me.ToolStripButton3.Name = "ToolStripButton3"
-        Me.ToolStripButton3.Size = New System.Drawing.Size(6, 54)
+        Me.ToolStripSeparator6.Name = "ToolStripSeparator6"
+        Me.ToolStripSeparator6.Size = New System.Drawing.Size(6, 54)
         '
         'btn_pause
         '
@@ -347,10 +345,10 @@ Partial Class main
         Me.btn_resume.Text = "Resume"
         Me.btn_resume.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
-        'ToolStripButton6
+        'ToolStripSeparator7
         '
-        Me.ToolStripButton6.Name = "ToolStripButton6"
-        Me.ToolStripButton6.Size = New System.Drawing.Size(6, 54)
+        Me.ToolStripSeparator7.Name = "ToolStripSeparator7"
+        Me.ToolStripSeparator7.Size = New System.Drawing.Size(6, 54)
         '
         'btn_remove
         '
@@ -394,10 +392,10 @@ Partial Class main
         Me.btn_settings.Text = "Preferences"
         Me.btn_settings.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
-        'brokentimer
+        'clipboardTimer
         '
-        Me.brokentimer.Enabled = True
-        Me.brokentimer.Interval = 500
+        Me.clipboardTimer.Enabled = True
+        Me.clipboardTimer.Interval = 500
         '
         'ToolTip1
         '
@@ -426,7 +424,7 @@ Partial Class main
         Me.TableLayoutPanel1.Controls.Add(Me.WebBrowser1, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.videopanel, 0, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.listview1, 0, 2)
-        Me.TableLayoutPanel1.Controls.Add(Me.vp, 0, 3)
+        Me.TableLayoutPanel1.Controls.Add(Me.formatPanel, 0, 3)
         Me.TableLayoutPanel1.Controls.Add(Me.tlsp_savetype, 0, 4)
         Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 57)
@@ -553,27 +551,27 @@ Partial Class main
         '
         Me.ColumnHeader4.Text = "Size"
         '
-        'vp
+        'formatPanel
         '
-        Me.vp.ColumnCount = 4
+        Me.formatPanel.ColumnCount = 4
         ' The fixed columns are 109 + 110 + 13 = 232 px, so the combo column gets 696 - 232 = 464.
         ' After its 3 px right margin the combo is 461 wide, and the Download button starts at 109
         ' + 464 = 573.
-        Me.vp.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 109.0!))
-        Me.vp.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.vp.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 110.0!))
-        Me.vp.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 13.0!))
-        Me.vp.Controls.Add(Me.urllabel, 0, 0)
-        Me.vp.Controls.Add(Me.res, 1, 0)
-        Me.vp.Controls.Add(Me.btn_download, 2, 0)
-        Me.vp.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.vp.Location = New System.Drawing.Point(0, 305)
-        Me.vp.Margin = New System.Windows.Forms.Padding(0, 10, 0, 0)
-        Me.vp.Name = "vp"
-        Me.vp.RowCount = 1
-        Me.vp.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.vp.Size = New System.Drawing.Size(696, 47)
-        Me.vp.TabIndex = 22
+        Me.formatPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 109.0!))
+        Me.formatPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.formatPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 110.0!))
+        Me.formatPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 13.0!))
+        Me.formatPanel.Controls.Add(Me.urllabel, 0, 0)
+        Me.formatPanel.Controls.Add(Me.LinkFormatCB, 1, 0)
+        Me.formatPanel.Controls.Add(Me.btn_download, 2, 0)
+        Me.formatPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.formatPanel.Location = New System.Drawing.Point(0, 305)
+        Me.formatPanel.Margin = New System.Windows.Forms.Padding(0, 10, 0, 0)
+        Me.formatPanel.Name = "formatPanel"
+        Me.formatPanel.RowCount = 1
+        Me.formatPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.formatPanel.Size = New System.Drawing.Size(696, 47)
+        Me.formatPanel.TabIndex = 22
         '
         'urllabel
         '
@@ -586,24 +584,24 @@ Partial Class main
         Me.urllabel.TabIndex = 6
         Me.urllabel.Text = "URL"
         '
-        'res
+        'LinkFormatCB
         '
-        Me.res.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LinkFormatCB.Dock = System.Windows.Forms.DockStyle.Fill
         ' OwnerDrawVariable makes the combo raise MeasureItem for each item's height and DrawItem
         ' to paint it. Without a DrawItem handler, the item text is not drawn.
-        Me.res.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawVariable
+        Me.LinkFormatCB.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawVariable
         ' Simple style keeps the list always open inside the row, so MaxDropDownItems has no
         ' visible effect.
-        Me.res.DropDownStyle = System.Windows.Forms.ComboBoxStyle.Simple
+        Me.LinkFormatCB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.Simple
         ' IntegralHeight off lets the list fill exactly the 41 px cell instead of shrinking to a
         ' whole number of item heights.
-        Me.res.IntegralHeight = False
-        Me.res.Location = New System.Drawing.Point(109, 3)
-        Me.res.Margin = New System.Windows.Forms.Padding(0, 3, 3, 3)
-        Me.res.MaxDropDownItems = 100
-        Me.res.Name = "res"
-        Me.res.Size = New System.Drawing.Size(461, 41)
-        Me.res.TabIndex = 5
+        Me.LinkFormatCB.IntegralHeight = False
+        Me.LinkFormatCB.Location = New System.Drawing.Point(109, 3)
+        Me.LinkFormatCB.Margin = New System.Windows.Forms.Padding(0, 3, 3, 3)
+        Me.LinkFormatCB.MaxDropDownItems = 100
+        Me.LinkFormatCB.Name = "LinkFormatCB"
+        Me.LinkFormatCB.Size = New System.Drawing.Size(461, 41)
+        Me.LinkFormatCB.TabIndex = 5
         '
         'btn_download
         '
@@ -632,7 +630,7 @@ Partial Class main
         Me.tlsp_savetype.Controls.Add(Me.Label2, 0, 0)
         Me.tlsp_savetype.Controls.Add(Me.savetext, 1, 0)
         Me.tlsp_savetype.Controls.Add(Me.saveto, 2, 0)
-        Me.tlsp_savetype.Controls.Add(Me.label_resolution, 3, 0)
+        Me.tlsp_savetype.Controls.Add(Me.infoButton, 3, 0)
         Me.tlsp_savetype.Dock = System.Windows.Forms.DockStyle.Fill
         Me.tlsp_savetype.Location = New System.Drawing.Point(0, 354)
         Me.tlsp_savetype.Margin = New System.Windows.Forms.Padding(0, 2, 0, 0)
@@ -676,15 +674,15 @@ Partial Class main
         Me.saveto.Text = "..."
         Me.saveto.UseVisualStyleBackColor = True
         '
-        'label_resolution
+        'infoButton
         '
-        Me.label_resolution.Image = CType(resources.GetObject("label_resolution.Image"), System.Drawing.Image)
-        Me.label_resolution.Location = New System.Drawing.Point(605, 3)
-        Me.label_resolution.Margin = New System.Windows.Forms.Padding(1, 3, 3, 3)
-        Me.label_resolution.Name = "label_resolution"
-        Me.label_resolution.Size = New System.Drawing.Size(29, 21)
-        Me.label_resolution.TabIndex = 18
-        Me.label_resolution.UseVisualStyleBackColor = True
+        Me.infoButton.Image = CType(resources.GetObject("infoButton.Image"), System.Drawing.Image)
+        Me.infoButton.Location = New System.Drawing.Point(605, 3)
+        Me.infoButton.Margin = New System.Windows.Forms.Padding(1, 3, 3, 3)
+        Me.infoButton.Name = "infoButton"
+        Me.infoButton.Size = New System.Drawing.Size(29, 21)
+        Me.infoButton.TabIndex = 18
+        Me.infoButton.UseVisualStyleBackColor = True
         '
         'ImageList3
         '
@@ -775,13 +773,13 @@ Partial Class main
         AddHandler Me.btn_info.MouseLeave, AddressOf Me.MoveUp_ToolStripItem_MouseLeave
         AddHandler Me.btn_settings.MouseEnter, AddressOf Me.MoveDown_ToolStripItem_MouseEnter
         AddHandler Me.btn_settings.MouseLeave, AddressOf Me.MoveDown_ToolStripItem_MouseLeave
-        AddHandler Me.res.SelectedIndexChanged, AddressOf Me.LinkFormatChanged
-        AddHandler Me.res.MeasureItem, AddressOf Me.historyToolbarKey_MeasureItem
-        AddHandler Me.res.DrawItem, AddressOf Me.historyToolbarKey_DrawItem
-        AddHandler Me.res.KeyDown, AddressOf Me.removeAddQueue
+        AddHandler Me.LinkFormatCB.SelectedIndexChanged, AddressOf Me.LinkFormatChanged
+        AddHandler Me.LinkFormatCB.MeasureItem, AddressOf Me.historyToolbarKey_MeasureItem
+        AddHandler Me.LinkFormatCB.DrawItem, AddressOf Me.historyToolbarKey_DrawItem
+        AddHandler Me.LinkFormatCB.KeyDown, AddressOf Me.removeAddQueue
         AddHandler Me.Button3.Click, AddressOf Me.srchDownloadsLnk
         AddHandler Me.saveto.Click, AddressOf Me.changeSaveLocation
-        AddHandler Me.label_resolution.Click, AddressOf Me.infolocation
+        AddHandler Me.infoButton.Click, AddressOf Me.infolocation
         AddHandler Me.VideoDownloader_MenuItem.Click, AddressOf Me.showVideoDownloader
         AddHandler Me.ClipboardMonitor_MenuItem.Click, AddressOf Me.SetClipboardMonitor
         AddHandler Me.ClipperControl_MenuItem.Click, AddressOf Me.ClipperControlButton
@@ -789,12 +787,12 @@ Partial Class main
         AddHandler Me.linkstatuslabel.Click, AddressOf Me.becomeVIP
         AddHandler Me.add.Click, AddressOf Me.AddFromClipBoard_ToolStripItem_Click
         AddHandler Me.remove.Click, AddressOf Me.deleteFromDownloadList
-        AddHandler Me.arr7.Click, AddressOf Me.SpyClipboard
-        AddHandler Me.arr9.Click, AddressOf Me.pauseAll
-        AddHandler Me.pro.Click, AddressOf Me.Editinfo
+        AddHandler Me.resumeMenuItem.Click, AddressOf Me.SpyClipboard
+        AddHandler Me.pauseMenuItem.Click, AddressOf Me.pauseAll
+        AddHandler Me.propertiesMenuItem.Click, AddressOf Me.Editinfo
         AddHandler Me.DismissAllToolStripMenuItem.Click, AddressOf Me.DismissFailedDownloads
         AddHandler Me.ClearItemsListBox.Click, AddressOf Me.clearcurrentLink
-        AddHandler Me.CopyItemURLToClipboard.Click, AddressOf Me.ShowUnhandlerClipboardURLs
+        AddHandler Me.PendingLinksToolStripMenuItem.Click, AddressOf Me.ShowUnhandlerClipboardURLs
         AddHandler Me.ContextMenuStrip2.Opening, AddressOf Me.selectedDownloadChangedEvent
         AddHandler Me.listview1.KeyDown, AddressOf Me.DownloadListviewKeyDown
         AddHandler Me.listview1.MouseDoubleClick, AddressOf Me.httpOpener
@@ -804,7 +802,7 @@ Partial Class main
         AddHandler Me.listview1.MouseUp, AddressOf Me.ReloadKrkWebFrm
         AddHandler Me.Resize, AddressOf Me.resetOnBrowserChange
         AddHandler Me.Timer1.Tick, AddressOf Me.checkDownloads
-        AddHandler Me.brokentimer.Tick, AddressOf Me.watchClipboard
+        AddHandler Me.clipboardTimer.Tick, AddressOf Me.watchClipboard
         ' ResumeLayout(False) ends the suspension without a layout pass. The PerformLayout call
         ' after each container then lays it out once, with all its children already in place.
         Me.StatusStrip.ResumeLayout(False)
@@ -815,8 +813,8 @@ Partial Class main
         Me.TableLayoutPanel1.ResumeLayout(False)
         Me.videopanel.ResumeLayout(False)
         Me.videopanel.PerformLayout()
-        Me.vp.ResumeLayout(False)
-        Me.vp.PerformLayout()
+        Me.formatPanel.ResumeLayout(False)
+        Me.formatPanel.PerformLayout()
         Me.tlsp_savetype.ResumeLayout(False)
         Me.tlsp_savetype.PerformLayout()
         Me.ResumeLayout(False)

@@ -206,7 +206,7 @@ Partial Public Class main
             lastFormat = DEFAULT_TITLE
         End If
 
-        res.Text = lastFormat
+        LinkFormatCB.Text = lastFormat
 
         'Chiavi integer
         val1 = readConfig.readValue(STRING_CONFIG, SIMULTANEOUS_DOWNLOAD, String.Empty) ' download simultanei
@@ -549,7 +549,7 @@ Partial Public Class main
     ' Caricamento immagini e stringhe nella combolist
     Private Sub loadImageForCombobox()
 
-        res.DropDownStyle = ComboBoxStyle.DropDownList
+        LinkFormatCB.DropDownStyle = ComboBoxStyle.DropDownList
 
         ' Images are added in the same order as the imageIndex keys, so image i and label i
         ' describe the same format. Hashtable.Add throws on a duplicate key, so this method can
@@ -598,19 +598,19 @@ Partial Public Class main
 
         End With
 
-        res.MaxDropDownItems = 6
-        res.Items.Clear()
-        res.Text = String.Empty
+        LinkFormatCB.MaxDropDownItems = 6
+        LinkFormatCB.Items.Clear()
+        LinkFormatCB.Text = String.Empty
 
         ' Items 0..18 follow the imageIndex keys, and the owner-draw handlers use e.Index as that
         ' key.
         For cont As Integer = 0 To 18
             ' Line breaks are removed so each format shows on one line.
             Dim nomeFormato As String = Join(Split(imageIndex.Item(cont), Environment.NewLine), "")
-            res.Items.Add(nomeFormato)
+            LinkFormatCB.Items.Add(nomeFormato)
         Next
 
-        res.Text = lastFormat
+        LinkFormatCB.Text = lastFormat
 
 
     End Sub
@@ -630,25 +630,25 @@ Partial Public Class main
 
             ' The height is the taller of image and text, plus 5%. A 16-pixel image and 14-pixel
             ' text give 16.8, stored as 17.
-            itemHeight = Math.Max(img.Height, e.Graphics.MeasureString(testo, res.Font).Height) * 1.05
+            itemHeight = Math.Max(img.Height, e.Graphics.MeasureString(testo, LinkFormatCB.Font).Height) * 1.05
 
             ' Return the height we need for and item.
             e.ItemHeight = itemHeight
 
 
-            If res.DropDownStyle = ComboBoxStyle.DropDownList Then
+            If LinkFormatCB.DropDownStyle = ComboBoxStyle.DropDownList Then
 
 
                 'Qui devo calcolare il testo della prima stringa cioè quella con solo il riferimento
 
-                res.ItemHeight = itemHeight
+                LinkFormatCB.ItemHeight = itemHeight
             Else
                 ' Other styles size each item from the text with line breaks removed.
-                res.ItemHeight = e.Graphics.MeasureString(testo2, res.Font).Height * 1.05
+                LinkFormatCB.ItemHeight = e.Graphics.MeasureString(testo2, LinkFormatCB.Font).Height * 1.05
             End If
 
 
-            e.ItemWidth = res.Width
+            e.ItemWidth = LinkFormatCB.Width
 
         Catch ex As Exception
 
@@ -681,9 +681,9 @@ Partial Public Class main
 
             Dim itemHeight As Single
 
-            If res.DrawMode = DrawMode.OwnerDrawFixed Then
-                itemHeight = Math.Max(img.Height, e.Graphics.MeasureString(testo, res.Font).Height) * 1.05
-                res.ItemHeight = itemHeight
+            If LinkFormatCB.DrawMode = DrawMode.OwnerDrawFixed Then
+                itemHeight = Math.Max(img.Height, e.Graphics.MeasureString(testo, LinkFormatCB.Font).Height) * 1.05
+                LinkFormatCB.ItemHeight = itemHeight
             End If
 
             Dim isHoovered As Boolean = selectedBool(e.State)

@@ -66,42 +66,42 @@ Partial Public Class main
     Friend WithEvents RemoveErrorsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
     Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip
     Friend WithEvents VideoDownloader_MenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClipboardMonitor_MenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClipperControl_MenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents arr5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents themesSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents lbl_active_downloads_number As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents tsl_status As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents arr1 As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents arr4 As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents arr6 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents separatorLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sizeLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents separatorLabel2 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents savedirstatuslabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents linkstatuslabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents add As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents remove As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents removeall As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents arr7 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents arr8 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents arr9 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents arr10 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents pro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents resumeMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents pauseMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents propertiesMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DismissAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ClearItemsListBox As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CopyItemURLToClipboard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PendingLinksToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents btn_newdownload As System.Windows.Forms.ToolStripButton
     Friend WithEvents btn_pause As System.Windows.Forms.ToolStripButton
     Friend WithEvents btn_resume As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents btn_remove As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents btn_info As System.Windows.Forms.ToolStripButton
     Friend WithEvents btn_settings As System.Windows.Forms.ToolStripButton
-    Friend WithEvents brokentimer As System.Windows.Forms.Timer
+    Friend WithEvents clipboardTimer As System.Windows.Forms.Timer
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents urltextbox As System.Windows.Forms.TextBox
     Friend WithEvents videopanel As System.Windows.Forms.TableLayoutPanel
@@ -109,14 +109,14 @@ Partial Public Class main
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents vp As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents formatPanel As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents urllabel As System.Windows.Forms.Label
-    Friend WithEvents res As System.Windows.Forms.ComboBox
+    Friend WithEvents LinkFormatCB As System.Windows.Forms.ComboBox
     Friend WithEvents btn_download As System.Windows.Forms.Button
     Friend WithEvents tlsp_savetype As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents savetext As System.Windows.Forms.TextBox
     Friend WithEvents saveto As System.Windows.Forms.Button
-    Friend WithEvents label_resolution As System.Windows.Forms.Button
+    Friend WithEvents infoButton As System.Windows.Forms.Button
 
     Dim remainingMessages As Boolean
     ''' <summary>

@@ -83,7 +83,7 @@ Public Class ListActionTests
         Dim info As alterDownload = Dismissing(Sub() form.btn_info.PerformClick(), "alterDownload").Cast(Of alterDownload).Single()
         Assert.Equal("failed", info.txtfname.Text)
         Assert.Equal("http://actions.example.test/missing.flv", info.TextBox1.Text)
-        form.CopyItemURLToClipboard.PerformClick()
+        form.PendingLinksToolStripMenuItem.PerformClick()
         Dim list As ManualURL = Global.AllVideoDownloader.My.MyProject.Forms.ManualURL
         Assert.Equal("http://actions.example.test/failed.html" & vbCrLf & "http://actions.example.test/missing.flv", list.TextBox1.Text)
         list.Close()
@@ -101,7 +101,7 @@ Public Class ListActionTests
         SelectRows(form, one, two)
         form.ContextMenuStrip2.Show(form.ListView1, Drawing.Point.Empty)
         Assert.False(form.DismissAllToolStripMenuItem.Available)
-        Assert.False(form.CopyItemURLToClipboard.Available)
+        Assert.False(form.PendingLinksToolStripMenuItem.Available)
         form.ContextMenuStrip2.Close()
         SelectRows(form, one)
         form.ContextMenuStrip2.Show(form.ListView1, Drawing.Point.Empty)

@@ -4,15 +4,15 @@ Public Class QualityTests
     Public Sub ChoosingAPresetLoadsItAndTheSavedOverride()
         Dim form As main = OpenMain()
         readConfig.writeValue("Visual Basic file" & programSettings, keyVideoCodec, "vp9")
-        form.res.SelectedIndex = 15
+        form.LinkFormatCB.SelectedIndex = 15
         Assert.True(form.btn_download.Enabled)
         Assert.Equal("vp9", videoCodec)
         Assert.Equal(1280, videoWidth)
         Assert.Equal("2500k", videoBitrate)
         Assert.Equal("Visual Basic file", readConfig.readValue(programSettings, cmbFormat, String.Empty))
-        form.res.SelectedIndex = 0
+        form.LinkFormatCB.SelectedIndex = 0
         Assert.False(form.btn_download.Enabled)
-        form.res.SelectedIndex = 18
+        form.LinkFormatCB.SelectedIndex = 18
         Assert.True(ManualMultiDLinks)
         CloseMain(form)
     End Sub
@@ -20,8 +20,8 @@ Public Class QualityTests
     <Fact>
     Public Sub UnregisteredUserGetsAutomaticInsteadOf1080p()
         Dim form As main = OpenMain()
-        form.res.SelectedIndex = 16
-        Assert.Equal(lblAuto, form.res.Text)
+        form.LinkFormatCB.SelectedIndex = 16
+        Assert.Equal(lblAuto, form.LinkFormatCB.Text)
         Assert.True(Global.AllVideoDownloader.My.MyProject.Forms.Purchase.Visible)
         Global.AllVideoDownloader.My.MyProject.Forms.Purchase.Close()
         CloseMain(form)

@@ -41,7 +41,7 @@ Public Class SettingsTests
         Try
             Dim form As main = OpenMain()
             Dim items = form.ToolStripDropDownButton1.DropDownItems.Cast(Of ToolStripItem).ToList()
-            Dim listed = items.Skip(items.IndexOf(form.arr5) + 1).Select(Function(i) i.Text).ToList()
+            Dim listed = items.Skip(items.IndexOf(form.themesSeparator) + 1).Select(Function(i) i.Text).ToList()
             Assert.Contains("blue", listed)
             Assert.Contains("green", listed)
             items.First(Function(i) i.Text = "green").PerformClick()

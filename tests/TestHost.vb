@@ -50,7 +50,7 @@ Public Module TestHost
         If Not keepSettings Then readConfig.writeValue(defaultFoldersSET, varChngVdsFolder, SaveFolder)
         Dim form As main = Global.AllVideoDownloader.My.MyProject.Forms.main
         form.Show()
-        WaitUntil(Function() form.res.Items.Count > 0, 20)
+        WaitUntil(Function() form.LinkFormatCB.Items.Count > 0, 20)
         Return form
     End Function
 
