@@ -9,13 +9,13 @@ Partial Public Class main
     Implements IHost
 
     Private addingManualUrl As Boolean
-    Private clipboardSupportedFormatsThread As Thread
-    Private passClipboardDLs As Boolean
+    Private batchThread As Thread
+    Private addedByHand As Boolean
     Private fileContent As String
     Private siteScript As IScript
     Private inProgressColor As Color
-    Private divxProgressColor As Color
-    Private removedURLlistSetup As Integer
+    Private waitingProgressColor As Color
+    Private repeatedURLsRemoved As Integer
 
     Public Function hostRGetString(ByRef MainString As String, ByRef StringBefore As String, ByRef StringAfter As String, Optional ByRef StringLoop As Short = 0, Optional ByRef CapsSensetive As Boolean = False) As String Implements IHost.hostRGetString
         Return getStringBetween(MainString, StringBefore, StringAfter, StringLoop, CapsSensetive)
@@ -280,13 +280,13 @@ Partial Public Class main
         ClipReg.Show()
     End Sub
 
-    Private Sub SpyClipboard(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub resumeDownloads(ByVal sender As Object, ByVal e As EventArgs)
         If btn_resume.Tag = eStop Then
             ' New String(0) {} holds one Nothing element, so Length is 1, not 0.
             ManualDownload = New String(0) {} 'Reset clipserver if process is stopping it
             btn_resume.Tag = Nothing
         Else
-            passClipboardDLs = False 'reset flag
+            addedByHand = False 'reset flag
 
             'Opens the Client
             ManualURL.ShowDialog()
@@ -300,9 +300,9 @@ Partial Public Class main
                     ' reset to 0 after the message so the next batch reports only its own count.
                     ManualDownload = DirectCast(removeRepeatedURLs(ManualDownload), String())
                     'Shows a message indicating how many URL's where removed
-                    If removedURLlistSetup > 0 Then
-                        MsgBox(removedURLlistSetup.ToString() & lblRepeatedURLsRm & lblOperationReady, MsgBoxStyle.Exclamation, eRemovedURLs)
-                        removedURLlistSetup = 0
+                    If repeatedURLsRemoved > 0 Then
+                        MsgBox(repeatedURLsRemoved.ToString() & lblRepeatedURLsRm & lblOperationReady, MsgBoxStyle.Exclamation, eRemovedURLs)
+                        repeatedURLsRemoved = 0
                     End If
                 End If
 
@@ -310,15 +310,15 @@ Partial Public Class main
                 ' its end).
                 btn_resume.Tag = eStop
                 ' Each start makes a new thread, so downloadPendingLinks runs off the UI thread.
-                clipboardSupportedFormatsThread = New Thread(AddressOf downloadPendingLinks)
-                clipboardSupportedFormatsThread.Name = "clipboardSupportedFormatsThread"
-                clipboardSupportedFormatsThread.Start()
+                batchThread = New Thread(AddressOf downloadPendingLinks)
+                batchThread.Name = "batchThread"
+                batchThread.Start()
             End If
         End If
     End Sub
 
     Private Sub AddLinkToQueueHandler(ByVal sender As Object, ByVal e As EventArgs)
-        passClipboardDLs = True 'Reset flag
+        addedByHand = True 'Reset flag
         Dim addLinkURL As String = urltextbox.Text
         If addLinkURL = String.Empty Then
             MsgBox(errorNoLink, MsgBoxStyle.Information, Application.ProductName)
@@ -331,7 +331,7 @@ Partial Public Class main
             Exit Sub
         End If
 
-        If CheckURLDownloadable(addLinkURL) Then
+        If IsNonDownloadableURL(addLinkURL) Then
             MsgBox(errCannotHandleURL, MsgBoxStyle.Information, lblError)
             Exit Sub
         End If
@@ -378,8 +378,8 @@ Partial Public Class main
                 If Not (siteScript Is Nothing) Then
 
                     siteScript.getDownloadLink(addLinkURL, dloadURL, fname)
-                    ' While this flag is True, dosomething and doDownloadingDivx wait in 50 ms
-                    ' steps, so they do not touch TotalDownloads while it is being resized. It
+                    ' While this flag is True, myDownloader_linkReady and videoDownloadDone wait in
+                    ' 50 ms steps, so they do not touch TotalDownloads while it is being resized. It
                     ' must be cleared again after queueDownload.
                     addingManualUrl = True
                     Dim cont As Long
@@ -450,15 +450,15 @@ Partial Public Class main
         urltextbox.Text = String.Empty
     End Sub
 
-    Private Sub removeAddQueue(ByVal sent As Object, ByVal Krk As System.Windows.Forms.KeyEventArgs)
+    Private Sub LinkFormatCB_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         btn_download.Enabled = False
     End Sub
 
-    Private Sub resetWebForm(ByVal sender As Object, ByVal e As ColumnWidthChangedEventArgs)
+    Private Sub ListView1_ColumnWidthChanged(ByVal sender As Object, ByVal e As ColumnWidthChangedEventArgs)
         CreateNewProgressThread()
     End Sub
 
-    Private Sub resetWebForm(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ListView1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         CreateNewProgressThread()
     End Sub
 
@@ -471,15 +471,15 @@ Partial Public Class main
         CreateNewProgressThread()
     End Sub
 
-    Private Sub resetOnBrowserChange(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub main_Resize(ByVal sender As Object, ByVal e As EventArgs)
         adaptColumns()
     End Sub
 
-    Private Sub ResetKrkWebfrm(ByVal FrmRst As Object, ByVal FrnRt As EventArgs)
+    Private Sub ListView1_Resize(ByVal sender As Object, ByVal e As EventArgs)
         CreateNewProgressThread()
     End Sub
 
-    Private Sub ReloadKrkWebFrm(ByVal FRRst As Object, ByVal FnrsK As EventArgs)
+    Private Sub ListView1_MouseUp(ByVal sender As Object, ByVal e As EventArgs)
         CreateNewProgressThread()
     End Sub
 
@@ -535,15 +535,15 @@ Partial Public Class main
         getFFMpegABaseURL.Show()
     End Sub
 
-    Private Sub srchDownloadsLnk(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub showAllVideos(ByVal sender As Object, ByVal e As EventArgs)
         Dim foundDownloads As Long = searchFolderDownloads(savelocation, savelocation, String.Empty)
     End Sub
 
-    Private Sub srhdwldsFLD(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub showSaveFolderInfo(ByVal sender As Object, ByVal e As EventArgs)
         MsgBox(ffmpegDownloaderSVR, MsgBoxStyle.OkOnly, Nothing)
     End Sub
 
-    Private Sub dosomething(ByVal opc As Integer, ByVal searchFirst As String, ByVal fname As String, ByVal varaddLinkURL As String) Handles myDownloader.linkReady
+    Private Sub myDownloader_linkReady(ByVal opc As Integer, ByVal url As String, ByVal title As String, ByVal link As String) Handles myDownloader.linkReady
         While addingManualUrl
             System.Threading.Thread.Sleep(50)
         End While
@@ -554,7 +554,7 @@ Partial Public Class main
             contlist = TotalDownloads.Length - 1
             getCurrentDownloads()
             Dim dwnlder As New videoCls
-            Dim vidName As String = fname
+            Dim vidName As String = title
             Dim compareStr As String = "&"
             vidName = downloadURLSource(vidName, compareStr)
             vidName = toFileName(vidName)
@@ -567,31 +567,31 @@ Partial Public Class main
             If vidName.Length = 0 Then
                 vidName = "unnamed"
             End If
-            dwnlder.createVideoInfo(varaddLinkURL, vidName, savelocation & vidName & cextension, searchFirst)
+            dwnlder.createVideoInfo(link, vidName, savelocation & vidName & cextension, url)
 
             ' This is the same grow-by-one step as in AddLinkToQueueHandler: contlist is the old
             ' last index, and the new last slot is left Nothing.
             ReDim Preserve TotalDownloads(TotalDownloads.Length)
             TotalDownloads(contlist) = dwnlder
             TotalDownloads(contlist).isCanceled = False
-            queueDownload(searchFirst, vidName, varaddLinkURL, TotalDownloads(contlist))
+            queueDownload(url, vidName, link, TotalDownloads(contlist))
             addingManualUrl = False
         Else
             ' The link goes into a new last slot. With 2 slots, contlist = 2, the array grows to 3
             ' and the number shown is 2.
             contlist = urlFinders.Length
             ReDim Preserve urlFinders(contlist)
-            urlFinders(contlist) = searchFirst
+            urlFinders(contlist) = url
             tsl_status.Text = contlist.ToString + vbNewLine + gReadyLinks
-            ' The per-link message only appears after a manual add. SpyClipboard clears this flag
+            ' The per-link message only appears after a manual add. resumeDownloads clears this flag
             ' so a clipboard batch runs without prompts.
-            If passClipboardDLs Then
-                MsgBox(errReadyLink + vbNewLine + searchFirst)
+            If addedByHand Then
+                MsgBox(errReadyLink + vbNewLine + url)
             End If
         End If
     End Sub
 
-    Private Sub doDownloadingDivx(ByVal id As String, ByVal downlink As String, ByVal downloadType As Integer)
+    Private Sub videoDownloadDone(ByVal id As String, ByVal downlink As String, ByVal downloadType As Integer)
         While addingManualUrl
             System.Threading.Thread.Sleep(50)
         End While
@@ -608,7 +608,7 @@ Partial Public Class main
                     End If
                 End If
             Next
-            adaptStatus(id, 3, downloadTypeText(downloadType), lblDetectingSize, 100, divxProgressColor, String.Empty)
+            adaptStatus(id, 3, downloadTypeText(downloadType), lblDetectingSize, 100, waitingProgressColor, String.Empty)
 
         Else
             For find = 0 To TotalDownloads.Length - 1
@@ -653,8 +653,9 @@ Partial Public Class main
         If ListView1.SelectedItems Is Nothing Then Exit Sub
         If ListView1.SelectedItems.Count = 0 Then Exit Sub
 
-        ' Entries are cancelled and removed but not flagged mustDelete, unlike noSpySpy. There is
-        ' no Exit For, so every entry with the selected ItemID is affected.
+        ' Entries are cancelled and removed but not flagged mustDelete, unlike
+        ' deleteSelectedDownloads. There is no Exit For, so every entry with the selected ItemID is
+        ' affected.
         For cont As Integer = 0 To ListView1.SelectedItems.Count - 1
             For cont2 As Integer = 0 To TotalDownloads.Length - 1
                 If Not (TotalDownloads(cont2) Is Nothing) Then
@@ -687,7 +688,7 @@ Partial Public Class main
         Next cont
     End Sub
 
-    Private Sub noSpySpy()
+    Private Sub deleteSelectedDownloads()
         'Checks if something is selected
         If ListView1.SelectedItems Is Nothing Then Exit Sub
         If ListView1.SelectedItems.Count = 0 Then Exit Sub
@@ -709,16 +710,16 @@ Partial Public Class main
     End Sub
 
     Private Sub deleteDownloadAndFile(ByVal sender As Object, ByVal e As EventArgs)
-        noSpySpy()
+        deleteSelectedDownloads()
     End Sub
 
     Private Sub DownloadListviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         If e.KeyCode = Keys.Delete Then
-            noSpySpy()
+            deleteSelectedDownloads()
         End If
     End Sub
 
-    Private Sub httpOpener(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub openDownloadedFile(ByVal sender As Object, ByVal e As MouseEventArgs)
         If ListView1.SelectedItems Is Nothing Then Exit Sub
         If ListView1.SelectedItems.Count = 0 Then
             Exit Sub

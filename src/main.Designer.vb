@@ -754,40 +754,40 @@ Partial Class main
         '
         'Handlers
         '
-        AddHandler Me.btn_newdownload.Click, AddressOf Me.AD_ManualUrl_ToolStripItem_Click
+        AddHandler Me.btn_newdownload.Click, AddressOf Me.btn_newdownload_Click
         AddHandler Me.btn_pause.Click, AddressOf Me.pauseAll
-        AddHandler Me.btn_resume.Click, AddressOf Me.SpyClipboard
+        AddHandler Me.btn_resume.Click, AddressOf Me.resumeDownloads
         AddHandler Me.btn_remove.Click, AddressOf Me.deleteDownloadAndFile
         AddHandler Me.btn_info.Click, AddressOf Me.Editinfo
         AddHandler Me.btn_settings.Click, AddressOf Me.SetGlobalProxy
         AddHandler Me.btn_download.Click, AddressOf Me.AddLinkToQueueHandler
-        AddHandler Me.btn_newdownload.MouseEnter, AddressOf Me.AD_ManualUrl_ToolStripItem_MouseEnter
-        AddHandler Me.btn_newdownload.MouseLeave, AddressOf Me.AD_ManualUrl_ToolStripItem_MouseLeave
-        AddHandler Me.btn_pause.MouseEnter, AddressOf Me.ClearListBox_ToolStripItem_MouseEnter
-        AddHandler Me.btn_pause.MouseLeave, AddressOf Me.ClearListBox_ToolStripItem_MouseLeave
-        AddHandler Me.btn_resume.MouseEnter, AddressOf Me.AddFromClipBoard_ToolStripItem_MouseEnter
-        AddHandler Me.btn_resume.MouseLeave, AddressOf Me.AddFromClipBoard_ToolStripItem_MouseLeave
-        AddHandler Me.btn_remove.MouseEnter, AddressOf Me.RemoveSelected_ToolStripItem_MouseEnter
-        AddHandler Me.btn_remove.MouseLeave, AddressOf Me.RemoveSelected_ToolStripItem_MouseLeave
-        AddHandler Me.btn_info.MouseEnter, AddressOf Me.MoveUp_ToolStripItem_MouseEnter
-        AddHandler Me.btn_info.MouseLeave, AddressOf Me.MoveUp_ToolStripItem_MouseLeave
-        AddHandler Me.btn_settings.MouseEnter, AddressOf Me.MoveDown_ToolStripItem_MouseEnter
-        AddHandler Me.btn_settings.MouseLeave, AddressOf Me.MoveDown_ToolStripItem_MouseLeave
+        AddHandler Me.btn_newdownload.MouseEnter, AddressOf Me.btn_newdownload_MouseEnter
+        AddHandler Me.btn_newdownload.MouseLeave, AddressOf Me.btn_newdownload_MouseLeave
+        AddHandler Me.btn_pause.MouseEnter, AddressOf Me.btn_pause_MouseEnter
+        AddHandler Me.btn_pause.MouseLeave, AddressOf Me.btn_pause_MouseLeave
+        AddHandler Me.btn_resume.MouseEnter, AddressOf Me.btn_resume_MouseEnter
+        AddHandler Me.btn_resume.MouseLeave, AddressOf Me.btn_resume_MouseLeave
+        AddHandler Me.btn_remove.MouseEnter, AddressOf Me.btn_remove_MouseEnter
+        AddHandler Me.btn_remove.MouseLeave, AddressOf Me.btn_remove_MouseLeave
+        AddHandler Me.btn_info.MouseEnter, AddressOf Me.btn_info_MouseEnter
+        AddHandler Me.btn_info.MouseLeave, AddressOf Me.btn_info_MouseLeave
+        AddHandler Me.btn_settings.MouseEnter, AddressOf Me.btn_settings_MouseEnter
+        AddHandler Me.btn_settings.MouseLeave, AddressOf Me.btn_settings_MouseLeave
         AddHandler Me.LinkFormatCB.SelectedIndexChanged, AddressOf Me.LinkFormatChanged
-        AddHandler Me.LinkFormatCB.MeasureItem, AddressOf Me.historyToolbarKey_MeasureItem
-        AddHandler Me.LinkFormatCB.DrawItem, AddressOf Me.historyToolbarKey_DrawItem
-        AddHandler Me.LinkFormatCB.KeyDown, AddressOf Me.removeAddQueue
-        AddHandler Me.Button3.Click, AddressOf Me.srchDownloadsLnk
+        AddHandler Me.LinkFormatCB.MeasureItem, AddressOf Me.LinkFormatCB_MeasureItem
+        AddHandler Me.LinkFormatCB.DrawItem, AddressOf Me.LinkFormatCB_DrawItem
+        AddHandler Me.LinkFormatCB.KeyDown, AddressOf Me.LinkFormatCB_KeyDown
+        AddHandler Me.Button3.Click, AddressOf Me.showAllVideos
         AddHandler Me.saveto.Click, AddressOf Me.changeSaveLocation
         AddHandler Me.infoButton.Click, AddressOf Me.infolocation
         AddHandler Me.VideoDownloader_MenuItem.Click, AddressOf Me.showVideoDownloader
         AddHandler Me.ClipboardMonitor_MenuItem.Click, AddressOf Me.SetClipboardMonitor
         AddHandler Me.ClipperControl_MenuItem.Click, AddressOf Me.ClipperControlButton
-        AddHandler Me.savedirstatuslabel.Click, AddressOf Me.srhdwldsFLD
+        AddHandler Me.savedirstatuslabel.Click, AddressOf Me.showSaveFolderInfo
         AddHandler Me.linkstatuslabel.Click, AddressOf Me.becomeVIP
-        AddHandler Me.add.Click, AddressOf Me.AddFromClipBoard_ToolStripItem_Click
+        AddHandler Me.add.Click, AddressOf Me.add_Click
         AddHandler Me.remove.Click, AddressOf Me.deleteFromDownloadList
-        AddHandler Me.resumeMenuItem.Click, AddressOf Me.SpyClipboard
+        AddHandler Me.resumeMenuItem.Click, AddressOf Me.resumeDownloads
         AddHandler Me.pauseMenuItem.Click, AddressOf Me.pauseAll
         AddHandler Me.propertiesMenuItem.Click, AddressOf Me.Editinfo
         AddHandler Me.DismissAllToolStripMenuItem.Click, AddressOf Me.DismissFailedDownloads
@@ -795,12 +795,12 @@ Partial Class main
         AddHandler Me.PendingLinksToolStripMenuItem.Click, AddressOf Me.ShowUnhandlerClipboardURLs
         AddHandler Me.ContextMenuStrip2.Opening, AddressOf Me.selectedDownloadChangedEvent
         AddHandler Me.listview1.KeyDown, AddressOf Me.DownloadListviewKeyDown
-        AddHandler Me.listview1.MouseDoubleClick, AddressOf Me.httpOpener
-        AddHandler Me.listview1.ColumnWidthChanged, AddressOf Me.resetWebForm
-        AddHandler Me.listview1.MouseWheel, AddressOf Me.resetWebForm
-        AddHandler Me.listview1.Resize, AddressOf Me.ResetKrkWebfrm
-        AddHandler Me.listview1.MouseUp, AddressOf Me.ReloadKrkWebFrm
-        AddHandler Me.Resize, AddressOf Me.resetOnBrowserChange
+        AddHandler Me.listview1.MouseDoubleClick, AddressOf Me.openDownloadedFile
+        AddHandler Me.listview1.ColumnWidthChanged, AddressOf Me.ListView1_ColumnWidthChanged
+        AddHandler Me.listview1.MouseWheel, AddressOf Me.ListView1_MouseWheel
+        AddHandler Me.listview1.Resize, AddressOf Me.ListView1_Resize
+        AddHandler Me.listview1.MouseUp, AddressOf Me.ListView1_MouseUp
+        AddHandler Me.Resize, AddressOf Me.main_Resize
         AddHandler Me.Timer1.Tick, AddressOf Me.checkDownloads
         AddHandler Me.clipboardTimer.Tick, AddressOf Me.watchClipboard
         ' ResumeLayout(False) ends the suspension without a layout pass. The PerformLayout call

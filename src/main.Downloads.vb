@@ -209,7 +209,7 @@ Partial Public Class main
 
                 ListView1.Items.Add(olvi)
                 AddHandler poDownload.progressChanged, AddressOf setInProgressStatus
-                AddHandler poDownload.downloadDone, AddressOf doDownloadingDivx
+                AddHandler poDownload.downloadDone, AddressOf videoDownloadDone
 
                 Application.DoEvents()
                 Me.ListView_AddProgressBar(ListView1, olvi.Index, 2)
@@ -451,7 +451,7 @@ Partial Public Class main
                                         If mcount < 1024 Then ''Deleting corrupted video files 
                                             TotalDownloads(n).StatusVariable = 6
                                             File.Delete(TotalDownloads(n).savePath)
-                                            adaptStatus(TotalDownloads(n).ItemID, 4, r.kq(84118931), r.kq(84118916), 0, divxProgressColor, String.Empty)
+                                            adaptStatus(TotalDownloads(n).ItemID, 4, r.kq(84118931), r.kq(84118916), 0, waitingProgressColor, String.Empty)
                                             TotalDownloads(n).StatusVariable = 11
                                         Else
                                             adaptStatus(TotalDownloads(n).ItemID, 2, lblCompleted, r.kq(84118916), 100, inProgressColor, String.Empty)
@@ -463,7 +463,7 @@ Partial Public Class main
                                         adaptStatus(TotalDownloads(n).ItemID, 1, lblDownloading & " of " & TotalDownloads(n).sizeKB & r.kq(84118960), TotalDownloads(n).downloadProgress.ToString & r.kq(84118973), TotalDownloads(n).downloadProgress.ToString, inProgressColor, "info: do a right click on an item of link list to see available options")
 
                                     Else
-                                        adaptStatus(TotalDownloads(n).ItemID, 3, lblWaiting, String.Empty, 100, divxProgressColor, String.Empty)
+                                        adaptStatus(TotalDownloads(n).ItemID, 3, lblWaiting, String.Empty, 100, waitingProgressColor, String.Empty)
 
                                     End If
 
@@ -488,7 +488,7 @@ Partial Public Class main
                                     TotalDownloads(n).hasFailed = True
                                     TotalDownloads(n).StatusVariable = 6
 
-                                    adaptStatus(TotalDownloads(n).ItemID, 4, TotalDownloads(n).failReason, 0, 0, divxProgressColor, String.Empty)
+                                    adaptStatus(TotalDownloads(n).ItemID, 4, TotalDownloads(n).failReason, 0, 0, waitingProgressColor, String.Empty)
                                 End If
 
                             End If

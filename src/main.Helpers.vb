@@ -23,7 +23,7 @@ Partial Public Class main
     Private Sub loadFrames()
         ReDim urlFinders(0)
         inProgressColor = Color.LimeGreen
-        divxProgressColor = Color.SteelBlue
+        waitingProgressColor = Color.SteelBlue
         REJECT_URLS = New List(Of String)
         Fill_Up_Reject()
     End Sub
@@ -96,7 +96,7 @@ Partial Public Class main
         Dim kept As New List(Of String)
         For Each url As String In urls
             If kept.Contains(url) Then
-                removedURLlistSetup += 1
+                repeatedURLsRemoved += 1
             Else
                 kept.Add(url)
             End If

@@ -16,12 +16,12 @@ Partial Public Class main
     ''' </summary>
     Private pButtonProgress() As ButtonProgress
     Private pProgressThread As Thread
-    Private ThreadEnded As Boolean
+    Private progressPassRunning As Boolean
 
     ''' <summary>
     ''' Keys 0..18 map to format labels, and the same index selects the icon in ImageList3.
     ''' </summary>
-    Private imageIndex As New Hashtable
+    Private formatTitles As New Hashtable
 
 
 #Region "Interface"
@@ -102,11 +102,11 @@ Partial Public Class main
     Private Sub pProgressThread_Elaborate()
         ' A pass is skipped while a previous one is still running. The called method catches its
         ' own exceptions, so the flag always returns to False.
-        If ThreadEnded = True Then Exit Sub
+        If progressPassRunning = True Then Exit Sub
 
-        ThreadEnded = True
+        progressPassRunning = True
         ProgressThread_DoElaborate()
-        ThreadEnded = False
+        progressPassRunning = False
     End Sub
     Private Sub ProgressThread_DoElaborate()
         Try
@@ -551,49 +551,49 @@ Partial Public Class main
 
         LinkFormatCB.DropDownStyle = ComboBoxStyle.DropDownList
 
-        ' Images are added in the same order as the imageIndex keys, so image i and label i
+        ' Images are added in the same order as the formatTitles keys, so image i and label i
         ' describe the same format. Hashtable.Add throws on a duplicate key, so this method can
-        ' fill imageIndex only once.
+        ' fill formatTitles only once.
         With ImageList3.Images
 
             .Add(SystemIcons.Application)
-            imageIndex.Add(0, "Adobe Flash Media File Type")
+            formatTitles.Add(0, "Adobe Flash Media File Type")
             .Add(SystemIcons.Asterisk)
-            imageIndex.Add(1, DEFAULT_TITLE)
+            formatTitles.Add(1, DEFAULT_TITLE)
             .Add(SystemIcons.Asterisk)
-            imageIndex.Add(2, "AXF file")
+            formatTitles.Add(2, "AXF file")
             .Add(SystemIcons.Error)
-            imageIndex.Add(3, "Adobe Authorware file")
+            formatTitles.Add(3, "Adobe Authorware file")
             .Add(SystemIcons.Exclamation)
-            imageIndex.Add(4, "Audio file")
+            formatTitles.Add(4, "Audio file")
             .Add(SystemIcons.Hand)
-            imageIndex.Add(5, "Adobe Dreamweaver file")
+            formatTitles.Add(5, "Adobe Dreamweaver file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(6, "Flash video file")
+            formatTitles.Add(6, "Flash video file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(7, "Flash video file")
+            formatTitles.Add(7, "Flash video file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(8, "Adobe GoLive cascading style sheet document")
+            formatTitles.Add(8, "Adobe GoLive cascading style sheet document")
             .Add(SystemIcons.Information)
-            imageIndex.Add(9, "HyperText Markup Language file")
+            formatTitles.Add(9, "HyperText Markup Language file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(10, "Java archive file")
+            formatTitles.Add(10, "Java archive file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(11, "Java byte code file")
+            formatTitles.Add(11, "Java byte code file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(12, "Java source code file")
+            formatTitles.Add(12, "Java source code file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(13, "JScript file")
+            formatTitles.Add(13, "JScript file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(14, "Cascading style sheet document")
+            formatTitles.Add(14, "Cascading style sheet document")
             .Add(SystemIcons.Information)
-            imageIndex.Add(15, "Visual Basic file")
+            formatTitles.Add(15, "Visual Basic file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(16, "Visual basic script file")
+            formatTitles.Add(16, "Visual basic script file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(17, "Raster image file")
+            formatTitles.Add(17, "Raster image file")
             .Add(SystemIcons.Information)
-            imageIndex.Add(18, "Raster image file")
+            formatTitles.Add(18, "Raster image file")
             .Add(SystemIcons.Information)
 
         End With
@@ -602,11 +602,11 @@ Partial Public Class main
         LinkFormatCB.Items.Clear()
         LinkFormatCB.Text = String.Empty
 
-        ' Items 0..18 follow the imageIndex keys, and the owner-draw handlers use e.Index as that
+        ' Items 0..18 follow the formatTitles keys, and the owner-draw handlers use e.Index as that
         ' key.
         For cont As Integer = 0 To 18
             ' Line breaks are removed so each format shows on one line.
-            Dim nomeFormato As String = Join(Split(imageIndex.Item(cont), Environment.NewLine), "")
+            Dim nomeFormato As String = Join(Split(formatTitles.Item(cont), Environment.NewLine), "")
             LinkFormatCB.Items.Add(nomeFormato)
         Next
 
@@ -615,13 +615,13 @@ Partial Public Class main
 
     End Sub
 
-    Private Sub historyToolbarKey_MeasureItem(ByVal sender As Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs)
+    Private Sub LinkFormatCB_MeasureItem(ByVal sender As Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs)
 
         Try
             ' e.Index is -1 when there is no item to measure.
             If e.Index < 0 Then Exit Sub
 
-            Dim testo As String = imageIndex.Item(e.Index)
+            Dim testo As String = formatTitles.Item(e.Index)
             Dim testo2 As String = Join(Split(testo, Environment.NewLine), "")
 
             Dim img As Image = ImageList3.Images.Item(e.Index)
@@ -656,11 +656,11 @@ Partial Public Class main
 
     End Sub
 
-    Private Sub historyToolbarKey_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub LinkFormatCB_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
         Try
             If e.Index < 0 Then Exit Sub
 
-            Dim testo As String = imageIndex.Item(e.Index)
+            Dim testo As String = formatTitles.Item(e.Index)
 
             ' DrawItemState.Selected = 1, Focus = 16, NoFocusRect 512, NoAccelerator 256
 
@@ -702,7 +702,7 @@ Partial Public Class main
 
             Dim labelText As String
 
-            ' Case numbers must match the imageIndex keys. For 1 to 17, a format is selected
+            ' Case numbers must match the formatTitles keys. For 1 to 17, a format is selected
             ' first, then the extension, and only then is the label read.
             Select Case e.Index
 

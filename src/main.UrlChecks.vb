@@ -208,7 +208,7 @@ Partial Public Class main
     ''' link is blocked. Entries only match if they are stored in lowercase. A Nothing url counts as
     ''' not blocked.
     ''' </summary>
-    Private Function CheckURLDownloadable(ByVal url As String) As Boolean
+    Private Function IsNonDownloadableURL(ByVal url As String) As Boolean
         ' Any error inside the loop resumes at the next statement, and the function keeps whatever
         ' value it has at that point, False unless a match was already found.
         On Error Resume Next
@@ -220,7 +220,7 @@ Partial Public Class main
         ' url passes.
         For Each p In REJECT_URLS
             If url.ToLower.Contains(p) Then
-                CheckURLDownloadable = True
+                IsNonDownloadableURL = True
                 Exit For
             End If
         Next
@@ -276,7 +276,7 @@ Partial Public Class main
 
         For index As Integer = firstIndex To urls.Length - 1
             Dim url As String = urls(index)
-            If CheckURLDownloadable(url) Then
+            If IsNonDownloadableURL(url) Then
                 ' rejectedURLsCount is never reset here, so it keeps counting across calls.
                 rejectedURLsCount += 1
             Else
@@ -295,59 +295,59 @@ Partial Public Class main
         Return accepted
     End Function
 
-    Private Sub AD_ManualUrl_ToolStripItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_newdownload_Click(ByVal sender As Object, ByVal e As EventArgs)
         ManualURL.Show()
     End Sub
 
-    Private Sub AddFromClipBoard_ToolStripItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub add_Click(ByVal sender As Object, ByVal e As EventArgs)
         ManualURL.Show()
     End Sub
 
-    Private Sub MoveUp_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_info_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         btn_info.ForeColor = Color.Black
     End Sub
 
-    Private Sub MoveUp_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_info_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         btn_info.ForeColor = Color.White
     End Sub
 
-    Private Sub MoveDown_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_settings_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         btn_settings.ForeColor = Color.Black
     End Sub
 
-    Private Sub MoveDown_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_settings_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         btn_settings.ForeColor = Color.White
     End Sub
 
-    Private Sub RemoveSelected_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_remove_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         btn_remove.ForeColor = Color.Black
     End Sub
 
-    Private Sub RemoveSelected_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_remove_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         btn_remove.ForeColor = Color.White
     End Sub
 
-    Private Sub ClearListBox_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_pause_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         btn_pause.ForeColor = Color.Black
     End Sub
 
-    Private Sub ClearListBox_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_pause_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         btn_pause.ForeColor = Color.White
     End Sub
 
-    Private Sub AD_ManualUrl_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_newdownload_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         btn_newdownload.ForeColor = Color.Black
     End Sub
 
-    Private Sub AD_ManualUrl_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_newdownload_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         btn_newdownload.ForeColor = Color.White
     End Sub
 
-    Private Sub AddFromClipBoard_ToolStripItem_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_resume_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
         btn_resume.ForeColor = Color.Black
     End Sub
 
-    Private Sub AddFromClipBoard_ToolStripItem_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btn_resume_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
         btn_resume.ForeColor = Color.White
     End Sub
 

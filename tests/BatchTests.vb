@@ -56,7 +56,7 @@ Public Class BatchTests
         Dim form As main = OpenMain()
         Dim kept = DirectCast(Member(form, "removeRepeatedURLs", New Object() {New String() {"a", "b", "a", "a"}}), String())
         Assert.Equal({"a", "b"}, kept)
-        Assert.Equal(2, Member(form, "removedURLlistSetup"))
+        Assert.Equal(2, Member(form, "repeatedURLsRemoved"))
         CloseMain(form)
     End Sub
 
