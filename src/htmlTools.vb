@@ -43,30 +43,13 @@ Public Module htmlTools
         Return text.Substring(0, pos)
     End Function
 
-    ''' <summary>Decodes HTML entities (&amp;amp; &amp;#39; ...).</summary>
-    Public Function fo(ByVal text As String) As String
-        Return WebUtility.HtmlDecode(text)
-    End Function
-
     ''' <summary>Removes the characters a file name can't hold.</summary>
-    Public Function fl(ByVal filename As String) As String
+    Public Function removeInvalidChars(ByVal filename As String) As String
         If filename Is Nothing Then Return String.Empty
         For Each c As Char In IO.Path.GetInvalidFileNameChars()
             filename = filename.Replace(c.ToString(), String.Empty)
         Next
         Return filename
-    End Function
-
-    ''' <summary>Decodes the %xx codes of a link taken from a page.</summary>
-    Public Function jt(ByVal text As String) As String
-        If text Is Nothing Then Return String.Empty
-        Return Uri.UnescapeDataString(text.Replace("+", " "))
-    End Function
-
-    ''' <summary>Replaces every find in text.</summary>
-    Public Function jt(ByVal text As String, ByVal find As String, ByVal replacement As String) As String
-        If String.IsNullOrEmpty(text) OrElse String.IsNullOrEmpty(find) Then Return text
-        Return text.Replace(find, replacement)
     End Function
 
 End Module

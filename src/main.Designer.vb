@@ -65,7 +65,7 @@ Partial Class main
         Me.videopanel = New System.Windows.Forms.TableLayoutPanel
         Me.Button3 = New System.Windows.Forms.Button
         Me.Label8 = New System.Windows.Forms.Label
-        Me.listview1 = New xListView.listViewx
+        Me.listview1 = New System.Windows.Forms.ListView
         Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader3 = New System.Windows.Forms.ColumnHeader

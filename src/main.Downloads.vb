@@ -73,7 +73,7 @@ Partial Public Class main
 
         mlinkpageOriginal = psUrl
 
-        mlinkpageOriginal = jt(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200")
+        mlinkpageOriginal = Replace(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200")
         mLink = getStringBetween(mlinkpageOriginal, "\200\200\200\201\200", "\200\200\200\201\200", 1, True)
         ' When the first extraction is empty, the marker is appended and extraction is tried once
         ' more.
@@ -94,35 +94,35 @@ Partial Public Class main
             ret = sendHttprequestYoutube(psUrl, mLinkInsideFrame)
             returnLink = extractVideoLink(mLinkInsideFrame)
             intitle = getStringBetween(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
-            intitle = jt(intitle, "\200\200\200\201\200", String.Empty)
-            intitle = jt(intitle, "\200\200\200a\201\200\200", String.Empty)
+            intitle = Replace(intitle, "\200\200\200\201\200", String.Empty)
+            intitle = Replace(intitle, "\200\200\200a\201\200\200", String.Empty)
             intitle = Trim(intitle)
         Else
             returnLink = extractVideoLink(mLinkInsideFrame)
             mLinkInsideFrame = downloadURLSource(psUrl)
             intitle = getStringBetween(mLinkInsideFrame, "\200\200\200L\200", "\200\200\200a", 1, True)
-            intitle = jt(intitle, "\200\200\200\201\200", String.Empty)
-            intitle = jt(intitle, "\200\200\200a\201\200\200", String.Empty)
-            intitle = jt(intitle, "\200\200\200\201", " of ")
-            intitle = jt(intitle)
+            intitle = Replace(intitle, "\200\200\200\201\200", String.Empty)
+            intitle = Replace(intitle, "\200\200\200a\201\200\200", String.Empty)
+            intitle = Replace(intitle, "\200\200\200\201", " of ")
+            intitle = WebUtility.UrlDecode(intitle)
             intitle = Trim(intitle)
         End If
 
         ''we have some extra formating to do
-        intitle = jt(intitle, "\200\200\200\200 ", "+")
-        intitle = jt(intitle, "\200\200\200\201", "_")
-        intitle = jt(intitle, "\200\200\200\202", "\200\200\200\202")
-        intitle = jt(intitle, "\200\200\200\203", "\200\200\200\203")
-        intitle = jt(intitle, "\200\200\200\200", "\200\200\200\200")
-        intitle = jt(intitle, "\200\201", "\200\201")
-        intitle = jt(intitle, "\200\202", "\200\202")
-        intitle = jt(intitle, "\200\200", "\200\200")
-        intitle = jt(intitle, "\200\200", "\200\200")
-        intitle = jt(intitle, "\200\203", "\200\203")
-        intitle = jt(intitle, "L ", String.Empty)
+        intitle = Replace(intitle, "\200\200\200\200 ", "+")
+        intitle = Replace(intitle, "\200\200\200\201", "_")
+        intitle = Replace(intitle, "\200\200\200\202", "\200\200\200\202")
+        intitle = Replace(intitle, "\200\200\200\203", "\200\200\200\203")
+        intitle = Replace(intitle, "\200\200\200\200", "\200\200\200\200")
+        intitle = Replace(intitle, "\200\201", "\200\201")
+        intitle = Replace(intitle, "\200\202", "\200\202")
+        intitle = Replace(intitle, "\200\200", "\200\200")
+        intitle = Replace(intitle, "\200\200", "\200\200")
+        intitle = Replace(intitle, "\200\203", "\200\203")
+        intitle = Replace(intitle, "L ", String.Empty)
 
-        intitle = fo(intitle)
-        intitle = fl(intitle)
+        intitle = WebUtility.HtmlDecode(intitle)
+        intitle = removeInvalidChars(intitle)
         If intitle = String.Empty Then
             intitle = "demoinit.flv"
         End If
@@ -137,7 +137,7 @@ Partial Public Class main
         Dim mText As String
         Dim qualityStep As Integer
         mText = getStringBetween(e, "file=  ", "\200\200\200\201\200", 1, True)
-        mText = jt(mText)
+        mText = WebUtility.UrlDecode(mText)
         qualityStep = 0
 
         linkarray = Split(mText, "\200\206")
@@ -157,12 +157,12 @@ Partial Public Class main
         linkarray = Split(mText, "\200\206")
 
         If UBound(linkarray) > 0 Then
-            linkarray(0) = jt(linkarray(0))
-            linkarray(0) = jt(linkarray(0), "  ", "\200\200\200\201\200")
+            linkarray(0) = WebUtility.UrlDecode(linkarray(0))
+            linkarray(0) = Replace(linkarray(0), "  ", "\200\200\200\201\200")
             mLink = "\200\200\200\201\200" + linkarray(0) + "\200\200\200\201\200"
         Else
-            mText = jt(mText)
-            mText = jt(mText, "  ", "\200\200\200\201\200")
+            mText = WebUtility.UrlDecode(mText)
+            mText = Replace(mText, "  ", "\200\200\200\201\200")
             mLink = "\200\200\200\201\200" + mText + "\200\200\200\201\200"
         End If
 
@@ -733,16 +733,16 @@ ExitHandler:
     End Sub
 
     Public Function hostDecodeHTML(ByVal myString As String) As String Implements Interfaces.IHost.hostDecodeHTML
-        Return fo(myString)
+        Return WebUtility.HtmlDecode(myString)
 
     End Function
 
     Public Function hostRemoveInvalidChar(ByVal filename As String) As String Implements Interfaces.IHost.hostRemoveInvalidChar
-        Return fl(filename)
+        Return removeInvalidChars(filename)
     End Function
 
     Public Function hostReplaceHtmlCode(ByRef VideoSource As String) As String Implements Interfaces.IHost.hostReplaceHtmlCode
-        Return jt(VideoSource)
+        Return WebUtility.UrlDecode(VideoSource)
     End Function
 
 

@@ -126,7 +126,7 @@ Partial Public Class main
 
     ''' <summary>The path with the characters a file name can't hold removed from its name.</summary>
     Private Function prepareUrlForDisk(ByVal filePath As String) As String
-        Return Path.GetDirectoryName(filePath) & Path.DirectorySeparatorChar & fl(Path.GetFileName(filePath))
+        Return Path.GetDirectoryName(filePath) & Path.DirectorySeparatorChar & removeInvalidChars(Path.GetFileName(filePath))
     End Function
 
     Private Function ExtractDomainFromURL(ByVal url As String) As String

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Resources
 Imports System.Threading
-Imports xListView
 Imports System.Globalization
 Imports System.Security.Permissions
 Imports System.Runtime.InteropServices

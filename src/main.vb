@@ -41,7 +41,7 @@ Partial Public Class main
     Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents TextURL As System.Windows.Forms.TextBox
     Friend WithEvents Button5 As System.Windows.Forms.Button
-    Friend WithEvents ListView1 As xListView.listViewx
+    Friend WithEvents ListView1 As System.Windows.Forms.ListView
     Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader8 As System.Windows.Forms.ColumnHeader

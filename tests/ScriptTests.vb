@@ -64,9 +64,7 @@ End Class
         Assert.Equal(String.Empty, getStringBetween(page, "<b>", "<i>"))
         Assert.Equal("Tom ", downloadURLSource("Tom & Jerry", "&"))
         Assert.Equal("Tom", downloadURLSource("Tom", "&"))
-        Assert.Equal("ab", fl("a/b" & ChrW(0)))
-        Assert.Equal("http://h/a b", jt("http%3A%2F%2Fh%2Fa+b"))
-        Assert.Equal("a-b", jt("a b", " ", "-"))
+        Assert.Equal("ab", removeInvalidChars("a/b" & ChrW(0)))
     End Sub
 
 End Class
