@@ -709,89 +709,89 @@ Partial Public Class main
                     labelText = ADOBE_FLASH_MEDIA_FILE
 
                 Case 1
-                    fileFormatChoice.format13()
+                    fileFormatChoice.format3GP()
                     fileFormatChoice.setExtension(DEFAULT_TITLE)
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 2
-                    fileFormatChoice.format12()
+                    fileFormatChoice.format3GPHQ()
                     fileFormatChoice.setExtension("AXF file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 3
-                    fileFormatChoice.format4()
+                    fileFormatChoice.formatFLV426()
                     fileFormatChoice.setExtension("Adobe Authorware file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 4
-                    fileFormatChoice.format2()
+                    fileFormatChoice.formatMP4HQ()
                     fileFormatChoice.setExtension("Audio file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 5
-                    fileFormatChoice.format3()
+                    fileFormatChoice.formatPSP()
                     fileFormatChoice.setExtension("Adobe Dreamweaver file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 6
-                    fileFormatChoice.format9()
+                    fileFormatChoice.formatIPod()
                     fileFormatChoice.setExtension("Flash video file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 7
-                    fileFormatChoice.format10()
+                    fileFormatChoice.formatIPhone()
                     fileFormatChoice.setExtension("Flash video file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 8
-                    fileFormatChoice.format5()
+                    fileFormatChoice.formatAVI()
                     fileFormatChoice.setExtension("Adobe GoLive cascading style sheet document")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 9
-                    fileFormatChoice.format7()
+                    fileFormatChoice.formatMP4()
                     fileFormatChoice.setExtension("HyperText Markup Language file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 10
-                    fileFormatChoice.format8()
+                    fileFormatChoice.formatFLVLow()
                     fileFormatChoice.setExtension("Java archive file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 11
-                    fileFormatChoice.format6()
+                    fileFormatChoice.formatFLV()
                     fileFormatChoice.setExtension("Java byte code file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 12
-                    fileFormatChoice.format11()
+                    fileFormatChoice.format240P()
                     fileFormatChoice.setExtension("Java source code file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 13
-                    fileFormatChoice.format23()
+                    fileFormatChoice.format360P()
                     fileFormatChoice.setExtension("JScript file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 14
-                    fileFormatChoice.format31()
+                    fileFormatChoice.format480P()
                     fileFormatChoice.setExtension("Cascading style sheet document")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 15
-                    fileFormatChoice.format22()
+                    fileFormatChoice.format720P()
                     fileFormatChoice.setExtension("Visual Basic file")
                     labelText = fileFormatChoice.getLabelForExtension
 
                 Case 16
-                    fileFormatChoice.format21()
+                    fileFormatChoice.format1080P()
                     fileFormatChoice.setExtension("Visual basic script file")
-                    labelText = fileFormatChoice.getLng6ForExtension
+                    labelText = fileFormatChoice.getLabelWithExtension
 
                 Case 17
-                    fileFormatChoice.format26()
+                    fileFormatChoice.format4096P()
                     fileFormatChoice.setExtension("Raster image file")
-                    labelText = fileFormatChoice.getLng6ForExtension
+                    labelText = fileFormatChoice.getLabelWithExtension
 
                 Case 18
                     labelText = RASTER_IMAGE_FILE
