@@ -2,8 +2,7 @@ Imports System.IO
 
 Public Class ManualURL
 
-    Private t As System.Threading.Thread
-    Private M As main
+    Private downloadThread As System.Threading.Thread
 
     Private Sub cancel_btn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         ' Cancel leaves a one-element array holding Nothing rather than Nothing itself, so callers
@@ -22,9 +21,8 @@ Public Class ManualURL
         ManualDownload = Split(Me.TextBox1.Text, kq(84121470))
         ' Shown as a dialog (Resume), the caller starts the batch itself.
         If Not Me.Modal Then
-            M = mainWindow
-            t = New System.Threading.Thread(AddressOf M.downloadPendingLinks)
-            t.Start()
+            downloadThread = New System.Threading.Thread(AddressOf mainWindow.downloadPendingLinks)
+            downloadThread.Start()
         End If
         Me.Close()
 
@@ -44,7 +42,7 @@ Public Class ManualURL
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click
 
         Dim sr As StreamReader
-        Dim filepath11 As String
+        Dim filePath As String
         Dim str As String
 
         Try
@@ -56,9 +54,9 @@ Public Class ManualURL
 
             ' If the dialog is cancelled, FileNames is empty and this throws. The empty Catch then
             ' leaves the text box unchanged.
-            filepath11 = ofd.FileNames(0).ToString
+            filePath = ofd.FileNames(0).ToString
 
-            sr = New StreamReader(filepath11)
+            sr = New StreamReader(filePath)
 
             str = String.Empty
 
@@ -85,7 +83,7 @@ Public Class ManualURL
     Private Sub Button4_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button4.Click
 
         Dim sw As StreamWriter = Nothing
-        Dim filepath11 As String
+        Dim filePath As String
 
         If Me.TextBox1.Text = String.Empty Then Exit Sub
 
@@ -93,10 +91,10 @@ Public Class ManualURL
         Me.sfd1.Filter = kq(84130962)
         If Me.sfd1.ShowDialog() <> DialogResult.OK Then Exit Sub
 
-        filepath11 = sfd1.FileNames(0).ToString
+        filePath = sfd1.FileNames(0).ToString
         Try
             ' The save dialog has already asked before an existing file is replaced.
-            sw = New StreamWriter(filepath11, False)
+            sw = New StreamWriter(filePath, False)
         Catch
             MessageBox.Show(kq(84131000))
             Exit Sub

@@ -298,7 +298,7 @@ Partial Public Class main
                 If Not IS_REGISTERED Then
                     ' Repeated URLs are only removed when IS_REGISTERED is False. The counter is
                     ' reset to 0 after the message so the next batch reports only its own count.
-                    ManualDownload = DirectCast(removeRepeatedURLs(ManualDownload), String())
+                    ManualDownload = removeRepeatedURLs(ManualDownload)
                     'Shows a message indicating how many URL's where removed
                     If repeatedURLsRemoved > 0 Then
                         MsgBox(repeatedURLsRemoved.ToString() & lblRepeatedURLsRm & lblOperationReady, MsgBoxStyle.Exclamation, eRemovedURLs)
@@ -536,7 +536,7 @@ Partial Public Class main
     End Sub
 
     Private Sub showAllVideos(ByVal sender As Object, ByVal e As EventArgs)
-        Dim foundDownloads As Long = searchFolderDownloads(savelocation, savelocation, String.Empty)
+        searchFolderDownloads(savelocation, savelocation, String.Empty)
     End Sub
 
     Private Sub showSaveFolderInfo(ByVal sender As Object, ByVal e As EventArgs)
@@ -621,9 +621,9 @@ Partial Public Class main
             Next
             ' An id that no entry holds any more (the list was cleared) ends here.
             If find = TotalDownloads.Length Then Exit Sub
-            Dim FILDT As New IO.FileInfo(TotalDownloads(find).savePath)
+            Dim partialFile As New IO.FileInfo(TotalDownloads(find).savePath)
             ' A partial file under 1024 bytes is deleted; a larger one is kept.
-            If FILDT.Exists AndAlso FILDT.Length < 1024 Then
+            If partialFile.Exists AndAlso partialFile.Length < 1024 Then
                 IO.File.Delete(TotalDownloads(find).savePath)
             End If
             adaptStatus(id, 4, downloadTypeText(downloadType), lblPriorError, TotalDownloads(find).downloadProgress, inProgressColor, String.Empty)
@@ -749,8 +749,7 @@ Partial Public Class main
     ''' <param name="e">Event arguments</param>
     Private Sub selectedDownloadChangedEvent(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
 
-        ' The Handles clause ties this to FormClosing. More than one selected item hides the three
-        ' menu entries.
+        ' More than one selected item hides the three menu entries.
         If ListView1.SelectedItems.Count > 1 Then
             DismissAllToolStripMenuItem.Visible = False
             ClearItemsListBox.Visible = False

@@ -533,7 +533,7 @@ Partial Public Class main
             ' Math.Round uses banker's rounding by default, so 12.5 becomes 12 and 13.5 becomes
             ' 14.
             mFilesize = Math.Round(mFilesize, 0)
-            mPercentage = CType(mFilesize.ToString, Long)
+            mPercentage = CLng(mFilesize)
         End If
 
         Return mPercentage

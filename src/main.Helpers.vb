@@ -92,7 +92,7 @@ Partial Public Class main
         Return found
     End Function
 
-    Private Function removeRepeatedURLs(ByVal urls As String()) As Object
+    Private Function removeRepeatedURLs(ByVal urls As String()) As String()
         Dim kept As New List(Of String)
         For Each url As String In urls
             If kept.Contains(url) Then
