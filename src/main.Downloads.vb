@@ -622,7 +622,7 @@ ExitHandler:
         Dim mtitle As String
         Dim mvideosource As String
         Dim mclsDownloadPopulate As videoCls
-        Dim myfilesize As Long
+        Dim slot As Long
         Try
             changeStateMultiple(False)
             ManualDownload = RemoveRejectedUrls(ManualDownload)
@@ -679,7 +679,7 @@ ExitHandler:
                             ' grows by one, so an empty slot stays at the end. Example: after
                             ' clearDownloads, TotalDownloads has one empty slot 0; the entry goes
                             ' there and TotalDownloads grows to two slots.
-                            myfilesize = TotalDownloads.Length - 1
+                            slot = TotalDownloads.Length - 1
                             getCurrentDownloads()
 
                             mclsDownloadPopulate = New videoCls
@@ -696,10 +696,10 @@ ExitHandler:
                             mclsDownloadPopulate.createVideoInfo(mtitle, mvideosource, savelocation & mvideosource & "", ManualDownload(n))
 
                             ReDim Preserve TotalDownloads(TotalDownloads.Length)
-                            TotalDownloads(myfilesize) = mclsDownloadPopulate
-                            TotalDownloads(myfilesize).isCanceled = False
+                            TotalDownloads(slot) = mclsDownloadPopulate
+                            TotalDownloads(slot).isCanceled = False
 
-                            queueDownload(ManualDownload(n), mvideosource, mtitle, TotalDownloads(myfilesize))
+                            queueDownload(ManualDownload(n), mvideosource, mtitle, TotalDownloads(slot))
 
                             addingToQueue = False
                         End If

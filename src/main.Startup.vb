@@ -931,7 +931,7 @@ Partial Public Class main
     Public Sub addYoutubeVideo(ByVal file As String, ByVal title As String, ByVal originalURL As String) Implements Interfaces.IHost.addYoutubeVideo
         Dim nPosition As Long
 
-        Dim messaggio As String
+        Dim videoPath As String
         Dim newVideo As videoCls
 
 
@@ -942,13 +942,13 @@ Partial Public Class main
         ReDim Preserve TotalDownloads(TotalDownloads.Length)
 
         'Carico l'url
-        messaggio = savelocation & title & DOT & MP3
+        videoPath = savelocation & title & DOT & MP3
         ' The path above joins savelocation and title directly, so savelocation must end with a path
         ' separator.
-        messaggio = prepareUrlForDisk(messaggio)
+        videoPath = prepareUrlForDisk(videoPath)
 
         newVideo = New videoCls
-        newVideo.addVideo(file, title, messaggio, originalURL)
+        newVideo.addVideo(file, title, videoPath, originalURL)
 
         TotalDownloads(nPosition) = newVideo
         queueDownload(originalURL, title, file, TotalDownloads(nPosition))
